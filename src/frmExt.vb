@@ -1,0 +1,147 @@
+Imports WMPLib
+
+Public Class frmExt
+    Private FadeSpeed As Integer
+    Private InFade As Boolean = False
+    Private xOpacticy As Integer
+
+    Public Sub SetChannel(ByVal Channel As Integer)
+        ' Channel indices 0, 1, 2 map to audio tracks 1, 2, 3, and 3 wraps to track 1.
+        Channel += 1
+        If Channel = 4 Then
+            Channel = 1
+        End If
+
+        Dim xObj As IWMPControls3
+        xObj = player.Ctlcontrols
+
+        ' Switches only when at least two audio tracks exist.
+        If xObj.audioLanguageCount >= 2 Then
+            xObj.currentAudioLanguageIndex = Channel
+        End If
+
+    End Sub
+    Public Sub ShowPlayer(ByVal Showing As Boolean)
+        If Showing = True Then
+            Call FadeTo(100)
+        Else
+            Call FadeTo(0)
+        End If
+    End Sub
+    Public Sub SetPlayerSize()
+        player.Left = 0
+        player.Top = 0
+        player.Height = Me.Height
+        player.Width = Me.Width
+    End Sub
+    Private Sub frmExt_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Load
+        Call SetPlayerSize()
+    End Sub
+    Private Sub player_PlayStateChange(ByVal sender As Object, ByVal e As AxWMPLib._WMPOCXEvents_PlayStateChangeEvent) Handles player.PlayStateChange
+        Call frmMain.PlayerStatusChange()
+    End Sub
+
+    Private Sub frmExt_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Resize
+        Call SetPlayerSize()
+    End Sub
+
+    Private Sub player_GotFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles player.GotFocus
+        ' Keeps these windows above the video when the player takes focus.
+        frmLogo.BringToFront()
+        OSD_Message.BringToFront()
+        frmMain.BringToFront()
+    End Sub
+
+    Sub FadeTo(ByVal theOpacticy As Integer, Optional ByVal FadeSpd As Integer = 2)
+
+        ' Text-logo mode skips fading and shows or hides the player at once.
+        If UseTextLogo = True Then
+            If theOpacticy = 0 Then
+                player.Visible = False
+            Else
+                player.Visible = True
+            End If
+
+            Me.Opacity = theOpacticy / 100
+
+            Exit Sub
+
+        End If
+
+        If FadeEffect = False Then
+            Me.Opacity = theOpacticy / 100
+            Exit Sub
+        End If
+
+        ' While a fade runs, further calls are ignored, so the earlier target stands.
+        If Not InFade Then
+
+            xOpacticy = theOpacticy
+
+            FadeSpeed = FadeSpd
+
+            timerFade.Enabled = True
+
+            InFade = True
+
+            Dim C_O As Double = Me.Opacity * 100
+
+            If C_O > theOpacticy Then
+
+                FadeSpeed = -FadeSpd
+
+            Else
+
+                FadeSpeed = FadeSpd
+
+            End If
+
+
+        End If
+
+
+    End Sub
+
+    ''' <summary>
+    ''' At 30 ms per tick and step 2, a fade from 0 to 100 takes 50 ticks, about 1.5 s.
+    ''' </summary>
+    Private Sub timerFade_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timerFade.Tick
+
+        Dim I_theOpacticy As Integer = xOpacticy
+
+        Dim I_FadeSpeed As Integer
+
+        Dim C_Opactity As Double = Me.Opacity * 100
+
+        I_FadeSpeed = FadeSpeed
+
+        If C_Opactity = I_theOpacticy Then
+            timerFade.Enabled = False
+            InFade = False
+            Exit Sub
+        End If
+
+        C_Opactity += I_FadeSpeed
+
+        If I_FadeSpeed > 0 Then
+
+            ' Clamping lands on the target exactly, so the equality check above can stop the
+            ' timer.
+            If C_Opactity > I_theOpacticy Then C_Opactity = I_theOpacticy
+
+        Else
+
+            If C_Opactity < I_theOpacticy Then C_Opactity = I_theOpacticy
+
+        End If
+
+
+        Me.Opacity = C_Opactity / 100
+
+    End Sub
+
+    Private Sub player_Enter(ByVal sender As Object, ByVal e As System.EventArgs) Handles player.Enter
+
+    End Sub
+
+End Class

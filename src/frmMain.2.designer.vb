@@ -1,0 +1,59 @@
+Partial Class frmMain
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents timerSystem As System.Windows.Forms.Timer
+    Friend WithEvents timerMarkee As System.Windows.Forms.Timer
+    Friend WithEvents timerSwap As System.Windows.Forms.Timer
+    Friend WithEvents lcdDisplay As System.Windows.Forms.Label
+    Friend WithEvents imageNum As System.Windows.Forms.ImageList
+    Friend WithEvents cmdButton As System.Windows.Forms.Button
+    Friend WithEvents cmdExit As System.Windows.Forms.Label
+    Friend WithEvents imageFunc As System.Windows.Forms.ImageList
+    Friend WithEvents panelMarkee As System.Windows.Forms.Panel
+    Friend WithEvents labWelcome As System.Windows.Forms.Label
+    Friend WithEvents labMarkee As System.Windows.Forms.Label
+    Friend WithEvents timerStatus As System.Windows.Forms.Timer
+    Friend WithEvents lcdVolume As System.Windows.Forms.Label
+    Friend WithEvents lcdPause As System.Windows.Forms.Label
+    Friend WithEvents lcdPlay As System.Windows.Forms.Label
+    Friend WithEvents lcdStop As System.Windows.Forms.Label
+    Friend WithEvents lcdMute As System.Windows.Forms.Label
+    Friend WithEvents labVersion As System.Windows.Forms.Label
+    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents timerFade As System.Windows.Forms.Timer
+    Friend WithEvents panel_JuyinShadow As System.Windows.Forms.Panel
+    Friend WithEvents j_1 As System.Windows.Forms.Label
+    Friend WithEvents j_9 As System.Windows.Forms.Label
+    Friend WithEvents j_8 As System.Windows.Forms.Label
+    Friend WithEvents j_7 As System.Windows.Forms.Label
+    Friend WithEvents j_6 As System.Windows.Forms.Label
+    Friend WithEvents j_5 As System.Windows.Forms.Label
+    Friend WithEvents j_4 As System.Windows.Forms.Label
+    Friend WithEvents j_3 As System.Windows.Forms.Label
+    Friend WithEvents j_2 As System.Windows.Forms.Label
+    Friend WithEvents Label11 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents j_0 As System.Windows.Forms.Label
+    Friend WithEvents lab_0 As System.Windows.Forms.Label
+    Friend WithEvents lab_9 As System.Windows.Forms.Label
+    Friend WithEvents lab_6 As System.Windows.Forms.Label
+    Friend WithEvents lab_3 As System.Windows.Forms.Label
+    Friend WithEvents lab_8 As System.Windows.Forms.Label
+    Friend WithEvents lab_5 As System.Windows.Forms.Label
+    Friend WithEvents lab_2 As System.Windows.Forms.Label
+    Friend WithEvents lab_7 As System.Windows.Forms.Label
+    Friend WithEvents lab_4 As System.Windows.Forms.Label
+    Friend WithEvents lab_1 As System.Windows.Forms.Label
+    Friend WithEvents labJuyin As System.Windows.Forms.Label
+    Friend WithEvents panel_Juyin As System.Windows.Forms.Panel
+    Friend WithEvents panelFunc As System.Windows.Forms.Panel
+    Friend WithEvents func_Del As System.Windows.Forms.Label
+    Friend WithEvents func_Play As System.Windows.Forms.Label
+    Friend WithEvents func_Add As System.Windows.Forms.Label
+    Friend WithEvents func_Next As System.Windows.Forms.Label
+    Friend WithEvents func_Back As System.Windows.Forms.Label
+    Friend WithEvents func_FR As System.Windows.Forms.Label
+    Friend WithEvents func_FF As System.Windows.Forms.Label
+    Friend WithEvents func_Rec As System.Windows.Forms.Label
+
+End Class
