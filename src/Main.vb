@@ -10,8 +10,8 @@ Module Main
         Dim So As jetSong
         Dim fName As String, f As String = ""
 
-        ' FullName needs a backslash. With none, c stays 0 and Mid below throws on the invalid
-        ' start and length.
+        ' FullName needs a backslash or a slash. With none, c stays 0 and Mid below throws on the
+        ' invalid start and length.
         c = 0 : L = 0
         LenName = Len(FullName)
         L = LenName
@@ -22,7 +22,7 @@ Module Main
             ' backslash. The loop stops at that backslash.
             If Mid(FullName, i, 1) = "." Then
                 L = i
-            ElseIf Mid(FullName, i, 1) = "\" Then
+            ElseIf Mid(FullName, i, 1) = "\" Or Mid(FullName, i, 1) = "/" Then
                 c = i + 1
                 Exit Do
             End If
@@ -215,9 +215,8 @@ Module Main
         'db路徑
         DBPath = SysValue("DBPath", "Path", "{AppPath}")
         If DBPath = "{AppPath}" Then DBPath = myPath.FullPath
-        ' Upper-casing first makes the {APPDRIVE} token match whatever case the setting uses. The
-        ' whole path is left in upper case.
-        DBPath = Replace(UCase(DBPath), "{APPDRIVE}", myPath.Drive)
+        ' The {APPDRIVE} token matches whatever case the setting uses; the path keeps its own case.
+        DBPath = Replace(DBPath, "{APPDRIVE}", myPath.Drive, Compare:=CompareMethod.Text)
         'JetKtv基本設定 歌曲檔案搜尋路徑
         Dim PathCount As Short = 0
         ' Empty Path_n entries are skipped and the rest are packed: Path_1 and Path_5 set give
@@ -226,15 +225,15 @@ Module Main
             Dim xPath As String = SysValue("SongPath", "Path_" & J.ToString, "")
             If xPath.Length > 0 Then
                 PathCount += 1
-                Path(PathCount).FullPath = Replace(UCase(xPath), "{APPDRIVE}", myPath.Drive)
+                Path(PathCount).FullPath = Replace(xPath, "{APPDRIVE}", myPath.Drive, Compare:=CompareMethod.Text)
             End If
         Next
         ' Qualified because the local PathCount hides the module field.
         mod宣告.PathCount = PathCount
 
         If UCase(SysValue("SongPath", "UseDrive", "")) = "YES" Then
-            Dim xDrive As String = UCase(SysValue("SongPath", "Drive", ""))
-            DrivePath = Replace(xDrive, "{APPDRIVE}", myPath.Drive)
+            Dim xDrive As String = SysValue("SongPath", "Drive", "")
+            DrivePath = Replace(xDrive, "{APPDRIVE}", myPath.Drive, Compare:=CompareMethod.Text)
         End If
 
         '媒體檔案類型
@@ -258,7 +257,7 @@ Module Main
         AutoZoom = UCase(SysValue("Option", "AutoFullScreen", "")) = "YES"
         PlayerFull = UCase(SysValue("Option", "FillWideScreen", "")) = "YES"
         AutoStart = UCase(SysValue("Option", "AutoStart", "")) = "YES"
-        Volume = SysValue("Option", "Volume", "80")
+        Volume = SysValue("Option", "Volume", "8")
 
         RepeatMode = 0
         backQueTime = SysValue("Option", "BackQue", "60")

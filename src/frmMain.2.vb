@@ -62,8 +62,8 @@ Partial Public Class frmMain
         lcdMute.Size = GetSkinLocation("LCDVol").Size
         lcdVolume.Location = lcdMute.Location
         lcdVolume.Size = lcdMute.Size
-        lcdMute.Image = Image.FromFile(myPath.FullPath + "\Skin\" + Skin + "\LCD_Mute.png")
-        lcdVolume.Image = Image.FromFile(myPath.FullPath + "\Skin\" + Skin + "\LCD_Volume.png")
+        lcdMute.Image = Image.FromFile(myPath.FullPath + "/Skin/" + Skin + "/LCD_Mute.png")
+        lcdVolume.Image = Image.FromFile(myPath.FullPath + "/Skin/" + Skin + "/LCD_Volume.png")
         lcdMute.ImageAlign = ContentAlignment.MiddleLeft
         lcdVolume.ImageAlign = ContentAlignment.MiddleLeft
 
@@ -77,9 +77,9 @@ Partial Public Class frmMain
         lcdStop.Location = lcdPlay.Location
         lcdStop.Size = lcdPlay.Size
 
-        lcdPlay.Image = Image.FromFile(myPath.FullPath + "\Skin\" + Skin + "\LCD_Play.png")
-        lcdPause.Image = Image.FromFile(myPath.FullPath + "\Skin\" + Skin + "\LCD_Pause.png")
-        lcdStop.Image = Image.FromFile(myPath.FullPath + "\Skin\" + Skin + "\LCD_Stop.png")
+        lcdPlay.Image = Image.FromFile(myPath.FullPath + "/Skin/" + Skin + "/LCD_Play.png")
+        lcdPause.Image = Image.FromFile(myPath.FullPath + "/Skin/" + Skin + "/LCD_Pause.png")
+        lcdStop.Image = Image.FromFile(myPath.FullPath + "/Skin/" + Skin + "/LCD_Stop.png")
 
         lcdStop.ImageAlign = ContentAlignment.MiddleCenter
         lcdPlay.ImageAlign = ContentAlignment.MiddleCenter
@@ -268,7 +268,7 @@ Partial Public Class frmMain
             labSpace(xCount).Location = GetSkinLocation("MenuTitle").Location
             labSpace(xCount).Width = xWidth
             labSpace(xCount).Height = xHeight
-            labSpace(xCount).Image = Image.FromFile(myPath.FullPath + "\Skin\" + Skin + "\Space.png")
+            labSpace(xCount).Image = Image.FromFile(myPath.FullPath + "/Skin/" + Skin + "/Space.png")
             labSpace(xCount).ImageAlign = ContentAlignment.MiddleCenter
             Me.Controls.Add(labSpace(xCount))
         Next

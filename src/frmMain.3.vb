@@ -361,13 +361,13 @@ Partial Public Class frmMain
 						songPath = Path(p).FullPath
 						If tmpPath.FullPath = "" Then
 							For e As Integer = 1 To ExtCount
-								SongFullName = songPath & "\" & .Filename & Ext(e)
+								SongFullName = songPath & "/" & .Filename & Ext(e)
 								' This Exit For leaves only the extension loop; the check after it
 								' leaves the path loop.
 								If File.Exists(SongFullName) Then FoundFile = True : Exit For
 							Next
 						Else
-							SongFullName = songPath & "\" & .Filename
+							SongFullName = songPath & "/" & .Filename
 							FoundFile = File.Exists(SongFullName)
 						End If
 						If FoundFile Then Exit For
@@ -376,9 +376,9 @@ Partial Public Class frmMain
 					' When DrivePath is set, it is prefixed to tmpPath.Path and FullPath is not
 					' used.
 					If DrivePath.Length > 0 Then
-						SongFullName = DrivePath & tmpPath.Path & "\" & .Filename
+						SongFullName = DrivePath & tmpPath.Path & "/" & .Filename
 					Else
-						SongFullName = tmpPath.FullPath & "\" & .Filename
+						SongFullName = tmpPath.FullPath & "/" & .Filename
 					End If
 					FoundFile = File.Exists(SongFullName)
 				End If

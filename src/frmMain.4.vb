@@ -345,6 +345,21 @@ Partial Public Class frmMain
                 ' queue.
                 If RepeatMode = 3 Then RepeatMode = 0
                 Status_RepeatMode()
+            Case "ENV"
+                ' Steps the sound card's environment mode, back to 0 after the last (27).
+                If CMAudio8 Then
+                    Env += 1
+                    If Env > 27 Then Env = 0
+                    CMAudio_SetEnvMode(Env)
+                    ShowStatus(txt_Env & EnvName(Env), 30, "#ffffff")
+                End If
+            Case "EQ"
+                If CMAudio8 Then
+                    EQ += 1
+                    If EQ > 11 Then EQ = 0
+                    CMAudio_SetEQMode(EQ)
+                    ShowStatus(txt_EQ & EQName(EQ), 30, "#ffffff")
+                End If
         End Select
     End Function
 

@@ -63,6 +63,10 @@ Module modAPI
         Dim strKeyFile As String = myPath.FullPath & "\KeyDef.ini"
         KeyValue = Trim(GetINI("KeyBoard", KeyName, strKeyFile))
         If KeyValue = "" Then KeyValue = DefaultValue
+        ' Keys has several names for one key (Return and Enter, PageUp and Prior); the runtime's
+        ' own name is the one that KeyUp's KeyCode.ToString gives.
+        Dim theKey As Keys
+        If [Enum].TryParse(KeyValue, True, theKey) Then KeyValue = theKey.ToString
         KeyValue = UCase(KeyValue)
     End Function
     ''' <summary>
@@ -106,7 +110,7 @@ Module modAPI
     ''' </summary>
     Public Function LangValue(KeyName As String, Optional DefaultValue As String = "") As String
         Dim strValue As String = "", myXmlDoc As New XmlDocument, itemNode As XmlNodeList
-        myXmlDoc.Load(myPath.FullPath & "\lang\" & Language & ".xml")
+        myXmlDoc.Load(myPath.FullPath & "/lang/" & Language & ".xml")
         ' A missing node makes the next line fail; resuming skips it and keeps strValue empty.
         On Error Resume Next
         itemNode = myXmlDoc.SelectNodes("./jetktv/language")
@@ -121,7 +125,7 @@ Module modAPI
     ''' </summary>
     Public Function MenuValue(PathName As String, KeyName As String, Optional DefaultValue As String = "") As String
         Dim strValue As String = "", myXmlDoc As New XmlDocument, itemNode As XmlNodeList
-        myXmlDoc.Load(myPath.FullPath & "\lang\" & Language & ".xml")
+        myXmlDoc.Load(myPath.FullPath & "/lang/" & Language & ".xml")
         On Error Resume Next
         itemNode = myXmlDoc.SelectNodes("./jetktv/menu/" & PathName)
         strValue = itemNode.Item(0).SelectSingleNode("./" & KeyName).InnerText

@@ -63,7 +63,7 @@ Module modSkin
     ''' </summary>
     Public Sub InitSkin_Image()
         Dim strTemp As String = ""
-        strTemp = myPath.FullPath & "\Skin\" & Skin & "\"
+        strTemp = myPath.FullPath & "/Skin/" & Skin & "/"
         frmMain.BackgroundImage = Image.FromFile(strTemp & SkinValue("Setting", "Image", "Screen.bmp"))
         For i As Int16 = 0 To 11
             frmMain.imageNum.Images.Add(Image.FromFile(strTemp & "B_" & i.ToString & ".png"))

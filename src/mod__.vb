@@ -11,7 +11,7 @@ Friend Module mod宣告
     Public Const JET_ScreenCount As Integer = 25
     Public Const JET_PASSWORD As String = "YOUR_DB_PASSWORD"
     Public DBPath As String
-    Public DrivePath As String
+    Public DrivePath As String = ""
     Public myPath As jetPath
 #Region "設定參數"
     Public UseTextLogo As Boolean = False

@@ -1,0 +1,71 @@
+''' <summary>
+''' An on-screen display over the video: one line of text that fades in and out.
+''' </summary>
+Public Class frmMsg
+    ''' <summary>
+    ''' The window's height in twentieths of the video width (Player_Resize), and the font family.
+    ''' </summary>
+    Public msgSize As Double = 1
+    Public msgFont As String
+    Private FadeSpeed As Integer
+    Private xOpacticy As Integer
+
+    ''' <summary>
+    ''' n is a System.Drawing.ContentAlignment value: 2 is TopCenter, 4 is TopRight.
+    ''' </summary>
+    Public Sub theAlign(ByVal n As Integer)
+        labMsg.TextAlign = n
+    End Sub
+
+    ''' <summary>
+    ''' Shows Msg in the HTML colour given and fades in to opacity_OSDMsg by steps of Speed.
+    ''' </summary>
+    Public Sub ShowMsg(ByVal Msg As String, Optional ByVal Speed As Integer = 10, Optional ByVal Color As String = "#ffffff")
+        labMsg.Font = New Font(If(msgFont, sysFont), Math.Max(1, Height * 0.7), FontStyle.Bold, GraphicsUnit.Pixel)
+        labMsg.ForeColor = theColor(Color)
+        labMsg.Text = Msg
+        FadeTo(opacity_OSDMsg, Speed)
+    End Sub
+
+    Public Sub ClearMsg(Optional ByVal Speed As Integer = 10)
+        FadeTo(0, Speed)
+    End Sub
+
+    ''' <summary>
+    ''' Ends a fade that is running and fades out from where it stands (FadeTo takes over).
+    ''' </summary>
+    Public Sub ClearMsgNow(Optional ByVal Speed As Integer = 10)
+        ClearMsg(Speed)
+    End Sub
+
+    ''' <summary>
+    ''' Steps the opacity towards theOpacticy percent by timer, or sets it at once when FadeEffect
+    ''' is off. A later call takes over from a fade that is running.
+    ''' </summary>
+    Public Sub FadeTo(ByVal theOpacticy As Integer, Optional ByVal FadeSpd As Integer = 2)
+        If FadeEffect = False Then
+            timerFade.Enabled = False
+            Me.Opacity = theOpacticy / 100
+            Exit Sub
+        End If
+        xOpacticy = theOpacticy
+        FadeSpeed = IIf(Me.Opacity * 100 > theOpacticy, -FadeSpd, FadeSpd)
+        timerFade.Enabled = True
+    End Sub
+
+    Private Sub timerFade_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timerFade.Tick
+        Dim C_Opactity As Double = Me.Opacity * 100
+        If C_Opactity = xOpacticy Then
+            timerFade.Enabled = False
+            Exit Sub
+        End If
+        C_Opactity += FadeSpeed
+        ' Clamping lands on the target exactly, so the check above stops the timer.
+        If FadeSpeed > 0 Then
+            If C_Opactity > xOpacticy Then C_Opactity = xOpacticy
+        Else
+            If C_Opactity < xOpacticy Then C_Opactity = xOpacticy
+        End If
+        Me.Opacity = C_Opactity / 100
+    End Sub
+End Class
