@@ -21,7 +21,7 @@ Public Class frmMsg
     ''' Shows Msg in the HTML colour given and fades in to opacity_OSDMsg by steps of Speed.
     ''' </summary>
     Public Sub ShowMsg(ByVal Msg As String, Optional ByVal Speed As Integer = 10, Optional ByVal Color As String = "#ffffff")
-        labMsg.Font = New Font(If(msgFont, sysFont), Math.Max(1, Height * 0.7), FontStyle.Bold, GraphicsUnit.Pixel)
+        labMsg.Font = New Font(If(msgFont, sysFont), Math.Max(1, ClientSize.Height * 0.6), FontStyle.Bold, GraphicsUnit.Pixel)
         labMsg.ForeColor = theColor(Color)
         labMsg.Text = Msg
         FadeTo(opacity_OSDMsg, Speed)
