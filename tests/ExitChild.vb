@@ -9,11 +9,11 @@ Public Module ExitChild
         AddHandler AppDomain.CurrentDomain.ProcessExit,
             Sub() Console.WriteLine("key={0} env={1} eq={2} db={3}", CMAudio_GetKeyShift(), CMAudio_GetEnvMode(), CMAudio_GetEQMode(), conn.State)
         ProgramFixture.Ui(Sub()
-                              ProgramFixture.Main.playFunc("KEYUP")
-                              ProgramFixture.Main.playFunc("ENV")
-                              ProgramFixture.Main.playFunc("EQ")
+                              ProgramFixture.MainForm.playFunc("KEYUP")
+                              ProgramFixture.MainForm.playFunc("ENV")
+                              ProgramFixture.MainForm.playFunc("EQ")
                               Console.WriteLine("before key={0} env={1} eq={2}", CMAudio_GetKeyShift(), CMAudio_GetEnvMode(), CMAudio_GetEQMode())
-                              ProgramFixture.Raise(ProgramFixture.Main.cmdExit, "OnClick", EventArgs.Empty)
+                              ProgramFixture.Raise(ProgramFixture.MainForm.cmdExit, "OnClick", EventArgs.Empty)
                           End Sub)
         Threading.Thread.Sleep(30000)
     End Sub

@@ -15,6 +15,8 @@ Public Class ProgramFixture
     ''' <summary>A song of 3 s at the player's 176,400 bytes a second.</summary>
     Public Const SongBytes As Integer = 529200
     Public Shared Errors As New List(Of Exception)
+    ''' <summary>The menu rows and the LCD when the start ended.</summary>
+    Public Shared StartRows() As String, StartLcd As String
     Private Shared startup As Form
 
     Public Sub New()
@@ -32,6 +34,7 @@ Public Class ProgramFixture
         For Each name As String In {"s1001.mpg", "s1003.mpg", "s1004.dat", "s2001.mpg", "s3001.mpg", "s4001.mpg", "s4002.mpg"}
             File.WriteAllBytes(IO.Path.Combine(SongDir, name), New Byte(SongBytes - 1) {})
         Next
+        File.WriteAllBytes(IO.Path.Combine(SongDir, "s6001.mpg"), New Byte(SongBytes * 10 - 1) {})
         File.WriteAllBytes(IO.Path.Combine(OwnDir, "s1002.mpg"), New Byte(SongBytes - 1) {})
         Dim db As String = IO.Path.Combine(AppDir, "song.mdb")
         File.Delete(db)
@@ -44,11 +47,12 @@ Public Class ProgramFixture
             AddSong(conn, "1001", 2, "晴天", 1, 1, "周杰倫", "", "s1001", 5, recent, "ㄑㄊ")
             AddSong(conn, "1002", 3, "七里香", 1, 1, "周杰倫", OwnDir, "s1002.mpg", 0, old, "ㄑㄌㄒ")
             AddSong(conn, "1003", 2, "倒帶", 1, 2, "蔡依林", "", "s1003", 2, recent, "ㄉㄉ")
-            AddSong(conn, "1004", 2, "倔強", 1, 3, "五月天", "<EXT>", "s1004.dat", 0, old, "ㄐㄐ")
+            AddSong(conn, "1004", 2, "倔強", 1, 3, "五月天", "<EXT>", "s1004.dat", 1, old, "ㄐㄐ")
             AddSong(conn, "2001", 6, "不能說的秘密", 1, 1, "周杰倫、蔡依林", "", "s2001", 3, recent, "ㄅㄋㄕㄉㄇㄇ")
             AddSong(conn, "3001", 2, "家後", 2, 4, "張惠妹", "", "s3001", 4, recent, "ㄐㄏ")
-            AddSong(conn, "4001", 4, "聽海", 3, 4, "張惠妹", "", "s4001", 0, old, "ㄊㄏ")
-            AddSong(conn, "4002", 4, "原來你什麼都不要", 3, 4, "張惠妹", "", "s4002", 0, old, "ㄩㄌㄋ")
+            AddSong(conn, "4001", 4, "聽海", 3, 4, "張惠妹", "", "s4001", 2, old, "ㄊㄏ")
+            AddSong(conn, "4002", 4, "原來你什麼都不要", 3, 4, "張惠妹", "", "s4002", 1, recent, "ㄩㄌㄋ")
+            AddSong(conn, "6001", 2, "長歌", 5, 1, "周杰倫", "", "s6001", 0, old, "ㄔㄍ")
             For i As Integer = 1 To 12
                 AddSong(conn, (5000 + i).ToString, 4, "歌曲" & i.ToString("00"), 4, 4, "張惠妹", "", "missing" & i, 0, old, "ㄍㄑ")
             Next
@@ -70,18 +74,20 @@ Public Class ProgramFixture
 
     ''' <summary>Shows frmStartup in a message loop on a thread of its own and waits for the main window.</summary>
     Public Shared Sub Start()
-        Dim ui As New Thread(Sub()
+        Dim programThread As New Thread(Sub()
                                  AddHandler Application.ThreadException, Sub(s, e) Errors.Add(e.Exception)
                                  startup = JetKTV2010.My.MyProject.Forms.frmStartup
                                  Application.Run(startup)
                              End Sub)
-        ui.SetApartmentState(ApartmentState.STA)
-        ui.IsBackground = True
-        ui.Start()
+        programThread.SetApartmentState(ApartmentState.STA)
+        programThread.IsBackground = True
+        programThread.Start()
         Do Until startup IsNot Nothing AndAlso startup.IsHandleCreated
             Thread.Sleep(50)
         Loop
-        WaitFor(Function() Main.Visible AndAlso Main.Opacity = 1, 60)
+        WaitFor(Function() MainForm.Visible AndAlso MainForm.Opacity = 1, 60)
+        StartRows = Rows()
+        StartLcd = Ui(Function() MainForm.lcdDisplay.Text)
     End Sub
 
     Public Shared Function Ui(Of T)(ByVal f As Func(Of T)) As T
@@ -102,7 +108,7 @@ Public Class ProgramFixture
     End Sub
 
     ''' <summary>The program's main window; on the program's thread only.</summary>
-    Public Shared ReadOnly Property Main As frmMain
+    Public Shared ReadOnly Property MainForm As frmMain
         Get
             Return JetKTV2010.My.MyProject.Forms.frmMain
         End Get
@@ -110,7 +116,7 @@ Public Class ProgramFixture
 
     ''' <summary>A private field of the main window.</summary>
     Public Shared Function Field(Of T)(ByVal name As String) As T
-        Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Main)
+        Return GetType(frmMain).GetField(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(MainForm)
     End Function
 
     ''' <summary>Raises an event of a control the way Windows Forms does, through its protected On... method.</summary>
@@ -120,6 +126,7 @@ Public Class ProgramFixture
 
     ''' <summary>The texts of the menu's ten rows.</summary>
     Public Shared Function Rows() As String()
+        WaitFor(Function() Not Field(Of Boolean)("inShowMenu"))
         Return Ui(Function() Field(Of Label())("labTitle").Skip(1).Take(10).Select(Function(l) l.Text).Where(Function(t) t <> "").ToArray())
     End Function
 
@@ -128,20 +135,35 @@ Public Class ProgramFixture
         Ui(Sub() Raise(Field(Of Label())("labTitle")(n), "OnClick", EventArgs.Empty))
     End Sub
 
-    Public Shared Sub Key(ByVal code As Keys)
-        Ui(Sub() Raise(Main, "OnKeyUp", New KeyEventArgs(code)))
+    Public Shared Sub Key(ByVal ParamArray codes() As Keys)
+        For Each code As Keys In codes
+            Ui(Sub() Raise(MainForm, "OnKeyUp", New KeyEventArgs(code)))
+        Next
     End Sub
+
+    ''' <summary>Clicks one of the window's buttons (cmdNum): 12 Back, 15 Play/Cut, 16 Channel, 17 Func.</summary>
+    Public Shared Sub Button(ByVal n As Integer)
+        Ui(Sub() Raise(Field(Of Button())("cmdNum")(n), "OnClick", EventArgs.Empty))
+    End Sub
+
+    Public Shared Function Status() As String
+        Return Ui(Function() OSD_Status.labMsg.Text)
+    End Function
+
+    Public Shared Function Queued() As String()
+        Return Ui(Function() Que.Skip(1).Take(QueCount).Select(Function(song) song.SongID).ToArray())
+    End Function
 
     ''' <summary>Stops playback and empties the queue, so a test starts from an idle program.</summary>
     Public Shared Sub Idle()
         Ui(Sub()
-               If Playing Then Main.playFunc("STOP")
+               If Playing Then MainForm.playFunc("STOP")
            End Sub)
         WaitFor(Function() Not Playing AndAlso Not Loading)
         Ui(Sub()
                QueCount = 0 : QuePoint = 0 : RepeatMode = 0
-               Main.StartPlay()
-               Main.BuildMenu("Menu_1")
+               MainForm.StartPlay()
+               MainForm.BuildMenu("Menu_1")
            End Sub)
     End Sub
 End Class
