@@ -73,8 +73,7 @@ Public Class frmExt
             Exit Sub
         End If
 
-        ' While a fade runs, further calls are ignored, so the earlier target stands.
-        If Not InFade Then
+        ' A call while a fade runs takes it over, so PlayerFadeout's wait for its target ends.
 
             xOpacticy = theOpacticy
 
@@ -97,7 +96,6 @@ Public Class frmExt
             End If
 
 
-        End If
 
 
     End Sub

@@ -12,8 +12,8 @@ Public Class ProgramFixture
     Public Shared ReadOnly AppDir As String = Application.StartupPath
     Public Shared ReadOnly SongDir As String = IO.Path.Combine(AppDir, "ktv", "songs")
     Public Shared ReadOnly OwnDir As String = IO.Path.Combine(AppDir, "ktv", "own")
-    ''' <summary>A song of 3 s at the player's 176,400 bytes a second.</summary>
-    Public Const SongBytes As Integer = 529200
+    ''' <summary>A song of 6 s at the player's 176,400 bytes a second, longer than the player's fade-in.</summary>
+    Public Const SongBytes As Integer = 1058400
     Public Shared Errors As New List(Of Exception)
     ''' <summary>The menu rows and the LCD when the start ended.</summary>
     Public Shared StartRows() As String, StartLcd As String
@@ -34,7 +34,7 @@ Public Class ProgramFixture
         For Each name As String In {"s1001.mpg", "s1003.mpg", "s1004.dat", "s2001.mpg", "s3001.mpg", "s4001.mpg", "s4002.mpg"}
             File.WriteAllBytes(IO.Path.Combine(SongDir, name), New Byte(SongBytes - 1) {})
         Next
-        File.WriteAllBytes(IO.Path.Combine(SongDir, "s6001.mpg"), New Byte(SongBytes * 10 - 1) {})
+        File.WriteAllBytes(IO.Path.Combine(SongDir, "s6001.mpg"), New Byte(SongBytes * 5 - 1) {})
         File.WriteAllBytes(IO.Path.Combine(OwnDir, "s1002.mpg"), New Byte(SongBytes - 1) {})
         Dim db As String = IO.Path.Combine(AppDir, "song.mdb")
         File.Delete(db)
@@ -67,6 +67,14 @@ Public Class ProgramFixture
             command.ExecuteNonQuery()
         End Using
     End Sub
+
+    ''' <summary>A value read from the song database as the program left it.</summary>
+    Public Shared Function DbValue(ByVal text As String) As Object
+        Using conn As New SqliteConnection("Data Source=" & IO.Path.Combine(AppDir, "song.mdb")), command As New SqliteCommand(text, conn)
+            conn.Open()
+            Return command.ExecuteScalar()
+        End Using
+    End Function
 
     Private Shared Sub AddSong(ByVal conn As SqliteConnection, ByVal id As String, ByVal word As Integer, ByVal title As String, ByVal type As Integer, ByVal singer As Integer, ByVal singerList As String, ByVal songPath As String, ByVal file As String, ByVal count As Integer, ByVal created As Date, ByVal juyin As String)
         Sql(conn, "INSERT INTO Tbl_Song VALUES (?,?,?,?,100,1,?,?,?,?,?,?,0,?)", id, word, title, type, singer, singerList, songPath, file, count, created.ToString("yyyy-MM-dd HH:mm:ss"), juyin)
@@ -145,6 +153,24 @@ Public Class ProgramFixture
     Public Shared Sub Button(ByVal n As Integer)
         Ui(Sub() Raise(Field(Of Button())("cmdNum")(n), "OnClick", EventArgs.Empty))
     End Sub
+
+    ''' <summary>Requests songs by number, as a click on a song row does.</summary>
+    Public Shared Sub Request(ByVal ParamArray ids() As String)
+        For Each id As String In ids
+            Ui(Sub() MainForm.MenuKey("S_" & id))
+        Next
+    End Sub
+
+    ''' <summary>Waits until the song with this number plays.</summary>
+    Public Shared Sub WaitPlaying(ByVal id As String)
+        WaitFor(Function() Playing AndAlso Song_Now.SongID = id AndAlso Not Loading)
+    End Sub
+
+    Public Shared ReadOnly Property Player As AxWMPLib.AxWindowsMediaPlayer
+        Get
+            Return JetKTV2010.My.MyProject.Forms.frmExt.player
+        End Get
+    End Property
 
     Public Shared Function Status() As String
         Return Ui(Function() OSD_Status.labMsg.Text)
