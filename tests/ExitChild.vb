@@ -6,6 +6,8 @@
 Public Module ExitChild
     Public Sub Main(ByVal args() As String)
         ProgramFixture.Start()
+        Threading.Thread.Sleep(500)
+
         AddHandler AppDomain.CurrentDomain.ProcessExit,
             Sub() Console.WriteLine("key={0} env={1} eq={2} db={3}", CMAudio_GetKeyShift(), CMAudio_GetEnvMode(), CMAudio_GetEQMode(), conn.State)
         ProgramFixture.Ui(Sub()

@@ -30,7 +30,7 @@ Public Class MenuTests
         ClickRow(10)
         ClickRow(10)
         Assert.Equal({"不能說的秘密(vs蔡依林)"}, Rows())
-        ' Twelve songs of language 4 make two pages: PgDn key, wheel over the menu, PgUp button.
+        ' Twelve songs of language 4 make two pages: PgDn key, wheel over the menu, PgUp key.
         Button(12) : Button(12)
         ClickRow(4) : ClickRow(10)
         Assert.Equal(10, Rows().Length)
@@ -40,7 +40,7 @@ Public Class MenuTests
         Assert.Equal("歌曲01", Rows()(0))
         Ui(Sub() Raise(MainForm, "OnMouseWheel", New MouseEventArgs(MouseButtons.None, 0, 100, 200, -120)))
         Assert.Equal(2, Rows().Length)
-        Button(13)
+        Key(Keys.PageUp)
         Assert.Equal(10, Rows().Length)
     End Sub
 
