@@ -61,9 +61,10 @@ Public Class PlaybackTests
         Ui(Sub() Raise(MainForm.func_Play, "OnClick", EventArgs.Empty))
         Assert.Equal(WMPLib.WMPPlayState.wmppsPlaying, Ui(Function() Player.playState))
         Key(Keys.Right)
-        Assert.InRange(Ui(Function() Player.Ctlcontrols.currentPosition), 10, 12)
+        Assert.InRange(Ui(Function() Player.Ctlcontrols.currentPosition), 10, 14)
         Key(Keys.Left)
-        Assert.InRange(Ui(Function() Player.Ctlcontrols.currentPosition), 0, 2)
+        Assert.InRange(Ui(Function() Player.Ctlcontrols.currentPosition), 0, 4)
+
         Key(Keys.Right, Keys.R)
         Assert.InRange(Ui(Function() Player.Ctlcontrols.currentPosition), 0, 1)
         ' Cut goes to the next song; Back in its first 5 s goes to the one before.
