@@ -10,6 +10,11 @@ Public Class PlaybackTests
         Button(15)
         WaitPlaying("1001")
         WaitFor(Function() MainForm.lcdDisplay.Text.StartsWith("00:0"))
+        ' A click on the LCD shows the time that remains.
+        Ui(Sub() Raise(MainForm.lcdDisplay, "OnClick", EventArgs.Empty))
+        WaitFor(Function() MainForm.lcdDisplay.Text.StartsWith("-00:0"))
+        Ui(Sub() Raise(MainForm.lcdDisplay, "OnClick", EventArgs.Empty))
+
         Assert.Equal(txt_btnCut, Ui(Function() Field(Of Button())("cmdNum")(15).Text))
         Assert.Equal(count + 1, DbValue("Select Song_Count From Tbl_Song Where Song_ID='1001'"))
         Assert.Equal(Today, CDate(DbValue("Select Song_LastPlay From Tbl_Song Where Song_ID='1001'")).Date)
