@@ -27,7 +27,16 @@ Public Class frmMsg
         FadeTo(opacity_OSDMsg, Speed)
     End Sub
 
+    ''' <summary>
+    ''' Under Mono the window manager's keep-above hint does not outlast a hide (ShowStatus hides
+    ''' OSD_Message), so it is set again when the window shows, as Windows keeps it.
+    ''' </summary>
+    Private Sub frmMsg_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+        If Visible Then TopMost = False : TopMost = True
+    End Sub
+
     Public Sub ClearMsg(Optional ByVal Speed As Integer = 10)
+
         FadeTo(0, Speed)
     End Sub
 
