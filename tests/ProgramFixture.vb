@@ -9,6 +9,7 @@ Imports Mono.Data.Sqlite
 ''' its own, which runs init(). Tests act on the program's thread through Ui.
 ''' </summary>
 Public Class ProgramFixture
+    Implements IDisposable
     Public Shared ReadOnly AppDir As String = Application.StartupPath
     Public Shared ReadOnly SongDir As String = IO.Path.Combine(AppDir, "ktv", "songs")
     Public Shared ReadOnly OwnDir As String = IO.Path.Combine(AppDir, "ktv", "own")
@@ -17,10 +18,16 @@ Public Class ProgramFixture
     Public Shared Errors As New List(Of Exception)
     ''' <summary>The menu rows and the LCD when the start ended.</summary>
     Public Shared StartRows() As String, StartLcd As String
-    Private Shared startup As Form
+    Private Shared startup As Form, programThread As Thread
 
     Public Sub New()
         If startup Is Nothing Then Prepare() : Start()
+    End Sub
+
+    ''' <summary>Ends the program's message loop, so that the test process can end.</summary>
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Ui(Sub() Application.Exit())
+        programThread.Join(10000)
     End Sub
 
     Public Shared Sub Prepare()
@@ -82,7 +89,8 @@ Public Class ProgramFixture
 
     ''' <summary>Shows frmStartup in a message loop on a thread of its own and waits for the main window.</summary>
     Public Shared Sub Start()
-        Dim programThread As New Thread(Sub()
+        programThread = New Thread(Sub()
+
                                  AddHandler Application.ThreadException, Sub(s, e) Errors.Add(e.Exception)
                                  startup = JetKTV2010.My.MyProject.Forms.frmStartup
                                  Application.Run(startup)
