@@ -36,7 +36,6 @@ Public Class frmMsg
     End Sub
 
     Public Sub ClearMsg(Optional ByVal Speed As Integer = 10)
-
         FadeTo(0, Speed)
     End Sub
 
