@@ -305,7 +305,8 @@ Partial Public Class frmMain
 							ShowMenu(tmpMenuNo)
 						Case 6
 							PageCurrent = 1 : PageTotel = 1
-							menuNow += 1
+							' Back and the breadcrumb rebuild the Juyin level where it stands.
+							If menuLevel(menuNow).Menu <> "Menu_6" Then menuNow += 1
 							For i As Short = 1 To menuNow - 1
 								ReSetMenuLevel(i)
 							Next

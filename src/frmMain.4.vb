@@ -77,9 +77,10 @@ Partial Public Class frmMain
                 menuLevel(menuNow).Title = Replace(menuTitle(4, theStr(1) + 1), "　", "")
                 BuildMenu("Singer", theStr(1))
             ' This jumps straight to a singer's song list by writing breadcrumb levels 2 and 3
-            ' directly, without changing menuNow. Field 1 is the title, field 2 the song-list
-            ' value and field 3 the singer category.
+            ' directly and making level 3 the current one. Field 1 is the title, field 2 the
+            ' song-list value and field 3 the singer category.
             Case "SingerList"
+                menuNow = 3 : clearMenuLevel()
                 menuLevel(2).Value = "Singer_" & theStr(3)
                 menuLevel(2).Menu = "Menu_4"
                 menuLevel(2).Title = Replace(menuTitle(4, theStr(3) + 1), "　", "")
@@ -368,6 +369,7 @@ Partial Public Class frmMain
         panel_JuyinShadow.Visible = False
         panel_Juyin.Visible = False
         inJuyin = False
+        Juyin = False : JuyinPos = 0
     End Sub
 
     Private Sub labLevel_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)

@@ -474,6 +474,8 @@ Partial Public Class frmMain
 
     Private Sub Label10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label10.Click
         Dim i As Integer
+        ' A symbol still being cycled is first committed as the timer would, so C removes it.
+        If Juyin Then labJuyin.Text &= "＿" : Juyin = False : JuyinPos = 0 : LastJuyinKey = 999
         If labJuyin.Text <> "　＿" Then
 
             labJuyin.Text = Mid(labJuyin.Text, 1, labJuyin.Text.Length - 2) & "＿"
@@ -498,6 +500,7 @@ Partial Public Class frmMain
 
         panel_Juyin.Visible = False
         inJuyin = False
+        Juyin = False : JuyinPos = 0
     End Sub
     Public Sub JuyinClick(ByVal n As Integer)
         Dim theChar As String

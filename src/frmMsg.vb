@@ -9,6 +9,7 @@ Public Class frmMsg
     Public msgFont As String
     Private FadeSpeed As Integer
     Private xOpacticy As Integer
+    Private placed As Point
 
     ''' <summary>
     ''' n is a System.Drawing.ContentAlignment value: 2 is TopCenter, 4 is TopRight.
@@ -33,6 +34,32 @@ Public Class frmMsg
     ''' </summary>
     Private Sub frmMsg_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
         If Visible Then TopMost = False : TopMost = True
+    End Sub
+
+    ''' <summary>
+    ''' A display only: its window takes no input, so showing it leaves the keyboard with the
+    ''' main window (Mono gives the X window no input hint for WS_DISABLED).
+    ''' </summary>
+    Protected Overrides ReadOnly Property CreateParams As CreateParams
+        Get
+            Dim cp As CreateParams = MyBase.CreateParams
+            cp.Style = cp.Style Or &H8000000 ' WS_DISABLED
+            Return cp
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Under Mono a borderless form shown again reports (0,0) while its window stays where it
+    ''' was; the window keeps the place the program gave it, so Player_Move's offsets hold.
+    ''' </summary>
+    Protected Overrides Sub SetBoundsCore(ByVal x As Integer, ByVal y As Integer, ByVal width As Integer, ByVal height As Integer, ByVal specified As BoundsSpecified)
+        placed = New Point(x, y)
+        MyBase.SetBoundsCore(x, y, width, height, specified)
+    End Sub
+
+    Protected Overrides Sub OnLocationChanged(ByVal e As EventArgs)
+        If Location <> placed Then Location = placed
+        MyBase.OnLocationChanged(e)
     End Sub
 
     Public Sub ClearMsg(Optional ByVal Speed As Integer = 10)

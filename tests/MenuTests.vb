@@ -73,8 +73,11 @@ Public Class MenuTests
         ' The singer of a song row leads to that singer's songs.
         Ui(Sub() Raise(Field(Of Label())("labSinger")(2), "OnClick", EventArgs.Empty))
         Assert.Equal({"晴天", "長歌", "七里香", "不能說的秘密(vs蔡依林)"}, Rows())
-        Assert.StartsWith("主選單>男歌星>周杰倫", Breadcrumbs())
+        ' The jump makes level 3 current, so Back goes to the singer menu.
+        Assert.Equal("主選單>男歌星>周杰倫", Breadcrumbs())
+        Assert.Equal(3, Ui(Function() menuNow))
         Button(12)
+        Assert.Equal("女歌星", Rows()(0))
         Ui(Sub() MainForm.MenuKey("Singer_2"))
         Assert.Equal({"五月天"}, Rows())
     End Sub
@@ -99,5 +102,31 @@ Public Class MenuTests
         WaitFor(Function() MainForm.labJuyin.Text = "　ㄓ＿")
         Assert.Equal({"周杰倫", "張惠妹"}, Rows())
         Ui(Sub() MainForm.DisableJuyin())
+    End Sub
+
+    <Fact>
+    Public Sub JuyinClearOrCloseDuringASymbolAndBackToTheKeypad()
+        Idle()
+        ClickRow(3)
+        ' C while a symbol still cycles removes it; OK then closes with no search left to run.
+        Key(Keys.D4)
+        Ui(Sub() Raise(MainForm.Label10, "OnClick", EventArgs.Empty))
+        Assert.Equal("　＿", Ui(Function() MainForm.labJuyin.Text))
+        Key(Keys.D4)
+        Ui(Sub() Raise(MainForm.Label11, "OnClick", EventArgs.Empty))
+        Threading.Thread.Sleep(2500)
+        WaitFor(Function() MainForm.labJuyin.Text = "")
+        Assert.Empty(Rows())
+        ' Back from a found singer's songs reopens the keypad at its own level.
+        Idle()
+        ClickRow(2) : ClickRow(5)
+        Ui(Sub() Raise(MainForm.j_5, "OnClick", EventArgs.Empty))
+        WaitFor(Function() MainForm.labJuyin.Text = "　ㄓ＿")
+        ClickRow(1)
+        Button(12)
+        Assert.Equal("主選單>歌星>注音", Breadcrumbs())
+        Assert.True(Ui(Function() MainForm.panel_Juyin.Visible))
+        Button(12)
+        Assert.Equal("女歌星", Rows()(0))
     End Sub
 End Class

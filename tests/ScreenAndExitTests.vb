@@ -26,6 +26,23 @@ Public Class ScreenAndExitTests
     End Sub
 
     <Fact>
+    Public Sub OsdShownAgainAfterAStatusKeepsItsPlaceAndTheKeys()
+        Idle()
+        Ui(Sub() MainForm.Activate())
+        Dim place As Point = Ui(Function() OSD_Message.Location)
+        Ui(Sub() MainForm.ShowStatus("status", 1))
+        WaitFor(Function() OSD_Message.Visible)
+        Threading.Thread.Sleep(1000)
+        Ui(Sub()
+               Assert.Same(MainForm, Form.ActiveForm)
+               Assert.Equal(place, OSD_Message.Location)
+               Player_Move(JetKTV2010.My.MyProject.Forms.frmExt.Left, JetKTV2010.My.MyProject.Forms.frmExt.Top)
+               Assert.Equal(place, OSD_Status.Location)
+               Assert.Equal(place.Y + OSD_Message.Height, OSD_Keyin.Top)
+           End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExitRestoresTheSoundCardAndClosesTheDatabase()
         Dim child As New Process With {.StartInfo = New ProcessStartInfo("mono", """" & IO.Path.Combine(AppDir, "JetKTV2010.Tests.exe") & """ exit") With {.UseShellExecute = False, .RedirectStandardOutput = True}}
         child.Start()
