@@ -495,12 +495,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub Label11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Label11.Click
-        labJuyin.Text = ""
-        panel_JuyinShadow.Visible = False
-
-        panel_Juyin.Visible = False
-        inJuyin = False
-        Juyin = False : JuyinPos = 0
+        DisableJuyin()
     End Sub
     Public Sub JuyinClick(ByVal n As Integer)
         Dim theChar As String
