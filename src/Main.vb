@@ -14,13 +14,13 @@ Module Main
         ' invalid start and length.
         c = 0 : L = 0
         LenName = Len(FullName)
-        L = LenName
+        L = LenName + 1
 
         i = LenName
         Do While i >= 1
-            ' Scanning backwards, each dot overwrites L, so L ends at the first dot after the last
-            ' backslash. The loop stops at that backslash.
-            If Mid(FullName, i, 1) = "." Then
+            ' Scanning backwards, only the first dot found sets L, so L ends at the last dot of the
+            ' name, or past the end when the name has none. The loop stops at the last backslash.
+            If Mid(FullName, i, 1) = "." And L > LenName Then
                 L = i
             ElseIf Mid(FullName, i, 1) = "\" Or Mid(FullName, i, 1) = "/" Then
                 c = i + 1

@@ -158,7 +158,7 @@ Partial Public Class frmMain
 			Dim I2 As Integer = (Page - 1) * 10 + i
 			' Song(0).SingerID holds the number of loaded songs, not a singer.
 			If I2 <= Song(0).SingerID Then
-				If InStr(quePlayed, Song(I2).SongID & "|") > 0 Then
+				If InStr("|" & quePlayed, "|" & Song(I2).SongID & "|") > 0 Then
 					If Playing And Song(I2).SongID = Song_Now.SongID Then
 						labTitle(i).ForeColor = colorPlaying
 					Else
@@ -218,9 +218,9 @@ Partial Public Class frmMain
 		Dim tmpInt As Integer
 		Select Case MenuNo
 			Case "SSong"
-				' Appending the separator lets the last name in SingerList match the same pattern
-				' as the names before it.
-				theSQL = "Select * From qty_SongNew Where SingerList+'" & txt_Dot & "' like '%" & Replace(theOption, "'", "''") & txt_Dot & "%' Order by Word, Stroke, Title"
+				' The separator on both sides lets the first and last names in SingerList match
+				' the same pattern as the others, and only as whole names.
+				theSQL = "Select * From qty_SongNew Where '" & txt_Dot & "'+SingerList+'" & txt_Dot & "' like '%" & txt_Dot & Replace(theOption, "'", "''") & txt_Dot & "%' Order by Word, Stroke, Title"
 				qtySong(theSQL, menuNow)
 				ShowSongs()
 			Case "New"
@@ -402,7 +402,8 @@ Partial Public Class frmMain
 						End If
 						' quePlayed is an ID list where each ID ends in "|" and IDs are only ever
 						' added, so the lists are recoloured only the first time a song is queued.
-						If InStr(quePlayed, .SongID & "|") = 0 Then
+						' The leading "|" keeps 12 from matching the end of 112.
+						If InStr("|" & quePlayed, "|" & .SongID & "|") = 0 Then
 							quePlayed += .SongID & "|"
 							If MenuList = 1 Then ChangeSongList()
 							If MenuList = 3 Then ChangeQueList()

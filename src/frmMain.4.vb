@@ -39,12 +39,14 @@ Partial Public Class frmMain
                         DeleteFromQue(theStr(2))
                     End If
                 Else
+                    ' The clicked entry is kept before the deletion moves the next one into its slot.
+                    Dim tmpSong As jetSong = Que(theStr(2))
                     If theStr(2) > QuePoint Then
                         DeleteFromQue(theStr(2))
                     End If
                     If theStr(1) = "file" Then
                         QueCount += 1
-                        Que(QueCount) = Que(theStr(2))
+                        Que(QueCount) = tmpSong
                         ShowQue(PageCurrent)
                     Else
                         PutInTheQue(theStr(1), True, InsertMode)
@@ -492,9 +494,11 @@ Partial Public Class frmMain
          r_sAlbum & "\0" & _
          r_sWMContentID & "\0" & vbNullChar
 
+        ' The text is copied to unmanaged memory, which stays in place until it is freed after the
+        ' loop; SendMessage pins oCDS itself for the call.
         With oCDS
-            .dwData = &H547
-            .lpData = VarPtr(sMsnInfo)
+            .dwData = New IntPtr(&H547)
+            .lpData = System.Runtime.InteropServices.Marshal.StringToHGlobalUni(sMsnInfo)
             ' cbData is a byte count, and .NET strings hold two bytes per character: 30 characters
             ' give 60 bytes.
             .cbData = Len(sMsnInfo) * 2
@@ -509,9 +513,10 @@ Partial Public Class frmMain
             If hwndMe > 0 Then
                 ' &H4A is WM_COPYDATA.
                 SendMessage(hwndMe, &H4A, 0, _
-                 VarPtr(oCDS))
+                 oCDS)
             End If
         Loop Until hwndMe = 0
+        System.Runtime.InteropServices.Marshal.FreeHGlobal(oCDS.lpData)
     End Sub
 
     Public Sub ClearOSD(Optional ByVal Speed As Short = 10)
@@ -606,7 +611,7 @@ Partial Public Class frmMain
             If labTitle(i).Text.Length > 0 Then
                 ' quePlayed holds song IDs, each followed by "|". Rows not found in it keep their
                 ' current colour.
-                If InStr(quePlayed, labID(i).Text & "|") > 0 Then
+                If InStr("|" & quePlayed, "|" & labID(i).Text & "|") > 0 Then
                     If labID(i).Text = Song_Now.SongID And Playing Then
                         labTitle(i).ForeColor = colorPlaying
                     Else

@@ -253,7 +253,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub frmMain_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles Me.DragEnter
-        e.Effect = DragDropEffects.All
+        If e.Data.GetDataPresent(DataFormats.FileDrop) Then e.Effect = DragDropEffects.All
     End Sub
 
     Public Sub PlayerFullSetting(ByVal Full As Boolean)
@@ -468,8 +468,8 @@ Partial Public Class frmMain
                 inScreenText &= Chr(n + 48)
             End If
         ElseIf n = 11 Then
-            ' Removing the last character also closes the on-screen entry.
-            If inScreenText.Length = 1 Then
+            ' Removing the last character, or a backspace with none typed, closes the on-screen entry.
+            If inScreenText.Length <= 1 Then
                 inScreenText = ""
                 inScreen = False
                 OSD_Keyin.ClearMsg(20)

@@ -690,9 +690,9 @@ Partial Public Class frmMain
     End Sub
 
     Private Structure COPYDATASTRUCT
-        Public dwData As Integer
+        Public dwData As IntPtr
         Public cbData As Integer
-        Public lpData As Integer
+        Public lpData As IntPtr
     End Structure
 
 End Class

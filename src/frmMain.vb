@@ -101,7 +101,7 @@ Partial Public Class frmMain
     Private Const WM_COPYDATA As Short = &H4A
 
     '----------Win Function-----------
-    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal Hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+    Private Declare Function SendMessage Lib "user32" Alias "SendMessageA" (ByVal Hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByRef lParam As COPYDATASTRUCT) As Integer
     ''' <summary>
     ''' The "A" aliases pass String arguments as ANSI text. Both calls return 0 when no matching
     ''' window is found.

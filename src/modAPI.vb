@@ -156,7 +156,7 @@ Module modAPI
         Dim strFontFile As String = System.Environment.GetEnvironmentVariable("WinDir") & "\Fonts\" & System.IO.Path.GetFileName(Filename)
         If Not System.IO.File.Exists(strFontFile) Then
             System.IO.File.Copy(Filename, strFontFile)
-            If AddFontResource(Filename) Then SendMessage(HWND_Broadcast, WM_FontChange, 0&, 0&)
+            If AddFontResource(strFontFile) Then SendMessage(HWND_Broadcast, WM_FontChange, 0&, 0&)
         End If
     End Sub
     ''' <summary>
@@ -249,10 +249,10 @@ Module modAPI
     End Function
     Public Function CMAudio_ReleaseInterface() As Boolean
         Dim RC As Integer
-        pInterface = 0
         On Error Resume Next
         RC = CMSUP_ReleaseInterface(pInterface)
         On Error GoTo 0
+        pInterface = 0
     End Function
     ''' <summary>
     ''' Any nonzero state counts as enabled. A failed call leaves bEnable at 0, which reads as off.

@@ -322,10 +322,10 @@ Friend Module mod宣告
                 SQL = "Select * From qty_SongNew "
             End If
             ' Month=3 keeps songs whose CreateDate is on or after the date three months before
-            ' now. The date is written in the short date format of the current culture, inside
-            ' Jet's # delimiters.
+            ' now. The date is written year first (yyyy-MM-dd), which Jet reads the same under any
+            ' culture, inside Jet's # delimiters.
             If Me.Month > 0 Then
-                SQL = SQL + "Where (CreateDate >= #" + FormatDateTime(DateAdd(DateInterval.Month, -Me.Month, Now), DateFormat.ShortDate) + "#) "
+                SQL = SQL + "Where (CreateDate >= #" + Format(DateAdd(DateInterval.Month, -Me.Month, Now), "yyyy-MM-dd") + "#) "
                 flag = True
             End If
             If Len(Me.Include) > 0 Then

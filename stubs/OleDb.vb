@@ -59,7 +59,7 @@ Namespace OleDb
             If top.Success Then sql = "Select " & sql.Substring(top.Length) & " LIMIT " & top.Groups(1).Value
             sql = Regex.Replace(sql, "#([^#]+)#", Function(m) "'" & JetDate(m.Groups(1).Value) & "'")
             sql = Regex.Replace(sql, "instr\(\s*1\s*,([^,]+),\s*('(?:[^']|'')*')\s*,\s*0\s*\)", "instr($1,$2)", RegexOptions.IgnoreCase)
-            sql = Regex.Replace(sql, "\+(?=\s*')", "||")
+            sql = Regex.Replace(sql, "\+(?=\s*')|(?<='\s*)\+", "||")
             Dim command As New SqliteCommand(sql, Connection.Sqlite)
             For Each parameter As OleDbParameter In Parameters
                 Dim value As Object = parameter.Value

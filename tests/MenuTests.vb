@@ -80,6 +80,9 @@ Public Class MenuTests
         Assert.Equal("女歌星", Rows()(0))
         Ui(Sub() MainForm.MenuKey("Singer_2"))
         Assert.Equal({"五月天"}, Rows())
+        ' A name matches whole names only: 依林 is not 蔡依林.
+        Ui(Sub() MainForm.MenuKey("SSong_9_依林"))
+        Assert.Empty(Rows())
     End Sub
 
     <Fact>

@@ -201,6 +201,8 @@ Public Class PlaybackTests
         Button(15)
         WaitPlaying("6001")
         Key(Keys.F12)
+        ' Delete with no digits typed only closes the entry.
+        Key(Keys.ControlKey, Keys.Delete)
         For Each digit As Keys In {Keys.NumPad4, Keys.NumPad0, Keys.NumPad0, Keys.NumPad1}
             Key(Keys.ControlKey, digit)
         Next

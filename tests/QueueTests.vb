@@ -9,6 +9,8 @@ Public Class QueueTests
     <Fact>
     Public Sub RequestByRowAndByNumber()
         Idle()
+        ' A song queued before whose number ends in this one's (11003) does not count as this one.
+        Ui(Sub() GetType(frmMain).GetField("quePlayed", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(MainForm, "11003|"))
         ' Enter with 1 to 10 picks that row of the page.
         Key(Keys.D1, Keys.Return)
         Assert.Equal("國語", Rows()(0))
@@ -19,6 +21,7 @@ Public Class QueueTests
         Assert.Equal("", Keyin())
         Assert.Equal({"1003"}, Queued())
         Assert.Equal(txt_Que & "1003-倒帶(蔡依林)", Status())
+        Assert.Equal("11003|1003|", Ui(Function() Field(Of String)("quePlayed")))
         ' The song's own path (1002) and a file name with its extension (1004, "<EXT>") are found too.
         Request("1002", "1004")
         Assert.Equal({"1003", "1002", "1004"}, Queued())
@@ -84,5 +87,15 @@ Public Class QueueTests
                Assert.Equal("s4001", Que(1).SongName)
                Assert.Equal(IO.Path.Combine(SongDir, "s4001.mpg"), Que(1).FullName)
            End Sub)
+        ' Clicking the file's entry moves that file to the end.
+        Request("1001", "1003")
+        ClickRow(6) : ClickRow(1)
+        ClickRow(1)
+        Assert.Equal({"1001", "1003", "file"}, Queued())
+        Assert.Equal(IO.Path.Combine(SongDir, "s4001.mpg"), Ui(Function() Que(3).FullName))
+        ' Only files are taken: dragged text is refused.
+        Dim text As New DragEventArgs(New DataObject(DataFormats.Text, "s4001"), 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
+        Ui(Sub() Raise(MainForm, "OnDragEnter", text))
+        Assert.Equal(DragDropEffects.None, text.Effect)
     End Sub
 End Class

@@ -9,6 +9,14 @@ Public Class RuleTests
         sql = New jetSQL With {.Month = 3, .Include = "It's", .Exclude = "x", .Where = "TypeID=1 or TypeID=2"}.SQL
         Assert.StartsWith("Select * From qty_SongNew Where (CreateDate >= #", sql)
         Assert.EndsWith("#)  and (instr(1,Title,'It''s',0) >0)  and (instr(1,Title,'x',0) =0)  and (TypeID=1 or TypeID=2) ", sql)
+        ' The date is written year first under a day-first culture too.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            Assert.Contains("#" & Now.AddMonths(-3).ToString("yyyy-MM-dd") & "#", New jetSQL With {.Month = 3}.SQL)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         ' Through the program's query: new songs of six months without "歌曲", and TOP.
         Assert.Equal(5, Ui(Function() getAutoPlaySong(New jetSQL With {.Month = 6, .Exclude = "歌曲"}.SQL)))
         Assert.Equal(2, Ui(Function() getAutoPlaySong(New jetSQL With {.Top = 2, .Include = "歌曲"}.SQL)))
@@ -20,9 +28,11 @@ Public Class RuleTests
         Assert.Equal({"D:\KTV\", "Song", ".mpg", "file"}, {song.Path, song.Filename, song.Ext, song.SongID})
         Assert.Equal({1, 2}, {CInt(song.MusicChannel), CInt(song.VocalChannel)})
         song = GetFilename("/srv/ktv/a.b.avi")
-        Assert.Equal({"/srv/ktv/", "a", ".b.avi"}, {song.Path, song.Filename, song.Ext})
-
+        Assert.Equal({"/srv/ktv/", "a.b", ".avi"}, {song.Path, song.Filename, song.Ext})
         Assert.Equal({3, 3}, {CInt(song.MusicChannel), CInt(song.VocalChannel)})
+        ' A dot in the name leaves the extension and its channels alone.
+        song = GetFilename("/srv/ktv/v1.0.mpg")
+        Assert.Equal({1, 2}, {CInt(song.MusicChannel), CInt(song.VocalChannel)})
     End Sub
 
     <Fact>
