@@ -255,8 +255,9 @@ Partial Public Class frmMain
 				qtySong(theSQL, 3)
 				ShowSongs()
 			Case "OrderNew"
-				' Limits the list to songs created within the last ten months.
-				theSQL = "Select TOP 200 * From qty_SongNew Where CreateDate > #" & FormatDateTime(DateAdd(DateInterval.Month, -10, Now), DateFormat.ShortDate) & "# and TypeID=" & theOption & " and Count>0 Order by Count Desc, Title"
+				' Limits the list to songs created within the last ten months. The date is written
+				' year first, which Jet reads the same under any culture.
+				theSQL = "Select TOP 200 * From qty_SongNew Where CreateDate > #" & Format(DateAdd(DateInterval.Month, -10, Now), "yyyy-MM-dd") & "# and TypeID=" & theOption & " and Count>0 Order by Count Desc, Title"
 				qtySong(theSQL, 3)
 				ShowSongs()
 			Case "Word"

@@ -56,7 +56,14 @@ Public Class MenuTests
         ClickRow(5)
         Assert.Equal({"聽海", "原來你什麼都不要"}, Rows())
         Button(12)
-        ClickRow(6)
+        ' The new-song ranking's date holds under a day-first culture too.
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-GB")
+        Try
+            ClickRow(6)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
         Assert.Equal({"原來你什麼都不要"}, Rows())
     End Sub
 
