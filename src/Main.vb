@@ -456,9 +456,9 @@ Module Main
     End Function
 
     Public Function GetDBValue(ByVal Name As String) As String
-        Dim strQL As String = "Select * From Tbl_Value Where ID=?"
+        Dim strSQL As String = "Select * From Tbl_Value Where ID=?"
         GetDBValue = ""
-        cmd.CommandText = strQL
+        cmd.CommandText = strSQL
         cmd.Connection = conn
         cmd.Parameters.Clear()
         cmd.Parameters.AddWithValue("@ID", If(Name, ""))
@@ -484,11 +484,11 @@ Module Main
         rs = cmd.ExecuteReader
         ' Select * is used only to count the Tbl_Song columns; the reader is closed before the
         ' command is reused.
-        Dim xx As Integer = rs.FieldCount
+        Dim columnCount As Integer = rs.FieldCount
         rs.Close()
         ' A 14-column Tbl_Song lacks Song_LastPlay. Adding it gives 15 columns, so this upgrade
         ' runs once per database; any other column count skips it.
-        If xx = 14 Then
+        If columnCount = 14 Then
             '更改資料表
             cmd.CommandText = "ALTER TABLE Tbl_Song ADD COLUMN " & "Song_LastPlay DateTime"
             cmd.Connection = conn

@@ -3,7 +3,7 @@ Imports WMPLib
 Public Class frmExt
     Private FadeSpeed As Integer
     Private InFade As Boolean = False
-    Private xOpacticy As Integer
+    Private xOpacity As Integer
 
     Public Sub SetChannel(ByVal Channel As Integer)
         ' Channel indices 0, 1, 2 map to audio tracks 1, 2, 3, and 3 wraps to track 1.
@@ -52,30 +52,30 @@ Public Class frmExt
         frmMain.BringToFront()
     End Sub
 
-    Sub FadeTo(ByVal theOpacticy As Integer, Optional ByVal FadeSpd As Integer = 2)
+    Sub FadeTo(ByVal theOpacity As Integer, Optional ByVal FadeSpd As Integer = 2)
 
         ' Text-logo mode skips fading and shows or hides the player at once.
         If UseTextLogo = True Then
-            If theOpacticy = 0 Then
+            If theOpacity = 0 Then
                 player.Visible = False
             Else
                 player.Visible = True
             End If
 
-            Me.Opacity = theOpacticy / 100
+            Me.Opacity = theOpacity / 100
 
             Exit Sub
 
         End If
 
         If FadeEffect = False Then
-            Me.Opacity = theOpacticy / 100
+            Me.Opacity = theOpacity / 100
             Exit Sub
         End If
 
         ' A call while a fade runs takes it over, so PlayerFadeout's wait for its target ends.
 
-            xOpacticy = theOpacticy
+            xOpacity = theOpacity
 
             FadeSpeed = FadeSpd
 
@@ -85,7 +85,7 @@ Public Class frmExt
 
             Dim C_O As Double = Me.Opacity * 100
 
-            If C_O > theOpacticy Then
+            If C_O > theOpacity Then
 
                 FadeSpeed = -FadeSpd
 
@@ -105,36 +105,36 @@ Public Class frmExt
     ''' </summary>
     Private Sub timerFade_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timerFade.Tick
 
-        Dim I_theOpacticy As Integer = xOpacticy
+        Dim I_theOpacticy As Integer = xOpacity
 
         Dim I_FadeSpeed As Integer
 
-        Dim C_Opactity As Double = Me.Opacity * 100
+        Dim nowOpacity As Double = Me.Opacity * 100
 
         I_FadeSpeed = FadeSpeed
 
-        If C_Opactity = I_theOpacticy Then
+        If nowOpacity = I_theOpacticy Then
             timerFade.Enabled = False
             InFade = False
             Exit Sub
         End If
 
-        C_Opactity += I_FadeSpeed
+        nowOpacity += I_FadeSpeed
 
         If I_FadeSpeed > 0 Then
 
             ' Clamping lands on the target exactly, so the equality check above can stop the
             ' timer.
-            If C_Opactity > I_theOpacticy Then C_Opactity = I_theOpacticy
+            If nowOpacity > I_theOpacticy Then nowOpacity = I_theOpacticy
 
         Else
 
-            If C_Opactity < I_theOpacticy Then C_Opactity = I_theOpacticy
+            If nowOpacity < I_theOpacticy Then nowOpacity = I_theOpacticy
 
         End If
 
 
-        Me.Opacity = C_Opactity / 100
+        Me.Opacity = nowOpacity / 100
 
     End Sub
 

@@ -118,7 +118,7 @@ Partial Public Class frmMain
                     End If
 
             End Select
-            If Remaing Then
+            If Remaining Then
                 x = "-" & theTime(CInt(frmExt.player.currentMedia.duration - frmExt.player.Ctlcontrols.currentPosition))
             Else
                 x = frmExt.player.Ctlcontrols.currentPositionString
@@ -277,7 +277,7 @@ Partial Public Class frmMain
     End Sub
 
     Public Sub HitButton(ByVal theButton As String)
-        Dim T1 As Byte
+        Dim ButtonNo As Byte
         Dim theMenu As jetOprate
         Dim theMenuArray() As String
         resetWaitTime()
@@ -317,12 +317,12 @@ Partial Public Class frmMain
                 panelFunc.Visible = True
             Case Else
                 If Mid(theButton, 1, 2) = "B_" Then
-                    ' T1 is a Byte, so the suffix must be numeric and within 0..255. "B_7" becomes
+                    ' ButtonNo is a Byte, so the suffix must be numeric and within 0..255. "B_7" becomes
                     ' "K_7", 10 is backspace, 11 is Enter, and other numbers are ignored.
-                    T1 = CInt(Mid(theButton, 3))
-                    Select Case T1
+                    ButtonNo = CInt(Mid(theButton, 3))
+                    Select Case ButtonNo
                         Case 0 To 9
-                            Keyin("K_" & Chr(48 + T1))
+                            Keyin("K_" & Chr(48 + ButtonNo))
                         Case 10 '"B_BS"
                             Keyin("K_BS")
                         Case 11 '"B_Enter"
@@ -436,25 +436,25 @@ Partial Public Class frmMain
 
     Private Sub lcdDisplay_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lcdDisplay.Click
         If Playing Then
-            Remaing = Not Remaing
+            Remaining = Not Remaining
         End If
 
     End Sub
 
     Private Sub timerFade_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerFade.Tick
-        Dim RangeFrom As Integer
+        Dim FadeStep As Integer
         Dim RangeTo As Integer
         Dim x As Double
-        RangeTo = xOpacticy
+        RangeTo = xOpacity
         x = Opacity * 100
-        RangeFrom = FadeSpeed
-        ' FadeSpeed is a signed step in percent and xOpacticy is the target percent. Clamping to
+        FadeStep = FadeSpeed
+        ' FadeSpeed is a signed step in percent and xOpacity is the target percent. Clamping to
         ' the target makes x equal RangeTo exactly so the timer can stop. Example: at 30 with step
         ' 10 and target 100, opacity goes 40, 50 ... 100. A step pointing away from the target
         ' snaps straight to it.
         If x <> RangeTo Then
-            x = x + RangeFrom
-            If RangeFrom > 0 Then
+            x = x + FadeStep
+            If FadeStep > 0 Then
                 If x > RangeTo Then
                     x = RangeTo
                 End If
@@ -619,15 +619,15 @@ Partial Public Class frmMain
 
 
     Public Function RGBtoHTML(ByVal r As Integer, ByVal g As Integer, ByVal b As Integer) As String
-        Dim hexR$, S$, T$
+        Dim hexR$, hexG$, hexB$
 
         If r > 255 Then r = 255
         If g > 255 Then g = 255
         If b > 255 Then b = 255
         hexR = Strings.Right("00" & Hex(r), 2)
-        S = Strings.Right("00" & Hex(g), 2)
-        T = Strings.Right("00" & Hex(b), 2)
-        Return "#" & hexR & S & T
+        hexG = Strings.Right("00" & Hex(g), 2)
+        hexB = Strings.Right("00" & Hex(b), 2)
+        Return "#" & hexR & hexG & hexB
     End Function
 
     Private Sub func_MouseEnter(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles func_Del.MouseEnter, func_Play.MouseEnter, func_Add.MouseEnter, func_Next.MouseEnter, func_Back.MouseEnter, func_FR.MouseEnter, func_FF.MouseEnter, func_Rec.MouseEnter, func_Stop.MouseEnter, func_Ins.MouseEnter, func_Exit.MouseEnter, func_Rep.MouseEnter, func_AB.MouseEnter, func_Volup.MouseEnter, func_Voldn.MouseEnter

@@ -2,24 +2,24 @@ Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
     '初始化按鈕
-    Public Sub SetButton(ByRef theButtoon As Button, ByVal ButtonName As String, Optional ByVal bgColor As String = "#000000")
+    Public Sub SetButton(ByRef theButton As Button, ByVal ButtonName As String, Optional ByVal bgColor As String = "#000000")
         ' The caller's variable is replaced with a new Button, which is why the parameter is
         ' ByRef. Calling again for the same slot adds a second button to the form and leaves the
         ' first one there with its handlers.
-        theButtoon = New Button
-        theButtoon.Name = ButtonName
-        theButtoon.FlatStyle = FlatStyle.Flat
-        theButtoon.FlatAppearance.BorderSize = 0
-        theButtoon.Visible = False
-        theButtoon.BackgroundImageLayout = ImageLayout.Stretch
-        theButtoon.Cursor = Cursors.Hand
-        theButtoon.BackColor = theColor(bgColor)
-        theButtoon.FlatAppearance.MouseOverBackColor = xMouseOver
-        theButtoon.FlatAppearance.MouseDownBackColor = xMouseDown
-        theButtoon.TabStop = False
-        Me.Controls.Add(theButtoon)
-        AddHandler theButtoon.Click, AddressOf cmdButton_Click
-        AddHandler theButtoon.KeyDown, AddressOf cmdButton_KeyDown
+        theButton = New Button
+        theButton.Name = ButtonName
+        theButton.FlatStyle = FlatStyle.Flat
+        theButton.FlatAppearance.BorderSize = 0
+        theButton.Visible = False
+        theButton.BackgroundImageLayout = ImageLayout.Stretch
+        theButton.Cursor = Cursors.Hand
+        theButton.BackColor = theColor(bgColor)
+        theButton.FlatAppearance.MouseOverBackColor = xMouseOver
+        theButton.FlatAppearance.MouseDownBackColor = xMouseDown
+        theButton.TabStop = False
+        Me.Controls.Add(theButton)
+        AddHandler theButton.Click, AddressOf cmdButton_Click
+        AddHandler theButton.KeyDown, AddressOf cmdButton_KeyDown
     End Sub
 
     '初始化文字區
@@ -467,14 +467,14 @@ Partial Public Class frmMain
         waitTime = backQueTime * 5
     End Sub
 
-    Public Sub FadeTo(ByVal theOpacticy As Integer, Optional ByVal FadeSpd As Integer = 2)
+    Public Sub FadeTo(ByVal theOpacity As Integer, Optional ByVal FadeSpd As Integer = 2)
 
         If FadeEffect = True Then
             ' While a fade is running, further calls are dropped rather than queued, so the later
             ' target is lost.
             If InFade = True Then Exit Sub
 
-            xOpacticy = theOpacticy
+            xOpacity = theOpacity
             FadeSpeed = FadeSpd
 
             timerFade.Enabled = True
@@ -483,7 +483,7 @@ Partial Public Class frmMain
             ' Picks the step sign from the current opacity, as the target is a percentage and
             ' Opacity a 0-1 fraction. At 0.3, a target of 100 steps +FadeSpd per tick; at 1.0, a
             ' target of 40 steps -FadeSpd.
-            If (Me.Opacity * 100) > theOpacticy Then
+            If (Me.Opacity * 100) > theOpacity Then
                 FadeSpeed = -FadeSpd
             Else
                 FadeSpeed = FadeSpd
@@ -491,7 +491,7 @@ Partial Public Class frmMain
         Else
             ' Without the fade effect the opacity is set at once, e.g. 40 becomes 0.4. frmExtBack
             ' follows only in ExtMode.
-            Me.Opacity = theOpacticy / 100
+            Me.Opacity = theOpacity / 100
 
             If ExtMode = True Then frmExtBack.Opacity = Me.Opacity
         End If

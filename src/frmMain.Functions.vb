@@ -147,7 +147,7 @@ Partial Public Class frmMain
     Public Function menuFunc(ByVal FuncName As String) As Short
         Select Case UCase(FuncName)
             Case "PGDN"
-                If PageCurrent < PageTotel Then
+                If PageCurrent < PageTotal Then
                     Select Case MenuList
                         Case 1
                             ShowSongs(PageCurrent + 1)

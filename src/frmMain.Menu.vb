@@ -20,8 +20,8 @@ Partial Public Class frmMain
 			PageCurrent = 1
 			Dim n As Integer = getdbSinger(3, theKey)
 			' Rounds up: 23 matches give 3 pages, and 0 matches give 0 pages.
-			PageTotel = n \ 10
-			If n Mod 10 > 0 Then PageTotel += 1
+			PageTotal = n \ 10
+			If n Mod 10 > 0 Then PageTotal += 1
 			For i As Short = 1 To menuNow
 				ReSetMenuLevel(i)
 			Next
@@ -64,8 +64,8 @@ Partial Public Class frmMain
 	End Sub
 	Sub MenuText(ByVal n As Short, Optional ByVal ID As String = "", Optional ByVal SingerID As Integer = 0, Optional ByVal SingerList As String = "", Optional ByVal SingerSex As Byte = 0, Optional ByVal Title As String = "", Optional ByVal Func As String = "")
 		Dim exBool As Boolean = False
-		Dim juySinger1 As String
-		Dim juySinger2 As String
+		Dim firstSinger As String
+		Dim otherSingers As String
 		Dim MultiSinger As Boolean
 		exBool = CBool(Title <> "")
 		If exBool Then
@@ -84,20 +84,20 @@ Partial Public Class frmMain
 			' uses the smaller font.
 			Dim a As Integer = InStr(SingerList, txt_Dot)
 			If a > 0 Then
-				juySinger1 = Mid(SingerList, 1, a - 1)
-				juySinger2 = Mid(SingerList, a + 1)
+				firstSinger = Mid(SingerList, 1, a - 1)
+				otherSingers = Mid(SingerList, a + 1)
 				MultiSinger = True
 			Else
-				juySinger1 = SingerList
-				juySinger2 = ""
+				firstSinger = SingerList
+				otherSingers = ""
 				MultiSinger = False
 			End If
 			' Name packs the first singer, SingerID and SingerSex, separated by underscores.
-			labSinger(n).Name = "SingerList_" & juySinger1 & "_" & SingerID.ToString & "_" & SingerSex
-			labSinger(n).Text = juySinger1
+			labSinger(n).Name = "SingerList_" & firstSinger & "_" & SingerID.ToString & "_" & SingerSex
+			labSinger(n).Text = firstSinger
 			labID(n).Text = ID
 			If MultiSinger Then
-				labTitle(n).Text = Title & "(vs" & juySinger2 & ")"
+				labTitle(n).Text = Title & "(vs" & otherSingers & ")"
 				labTitle(n).Font = New Font(labTitle(n).Font.FontFamily, sizeMenuVS, labTitle(n).Font.Style, GraphicsUnit.Pixel)
 			Else
 
@@ -106,7 +106,7 @@ Partial Public Class frmMain
 			End If
 			' Rows with neither singer nor ID, such as menu rows, move the number into the singer
 			' column.
-			labNum(n).Left = IIf(juySinger1 = "" And ID = "", labSinger(n).Left, labNumLoc.X)
+			labNum(n).Left = IIf(firstSinger = "" And ID = "", labSinger(n).Left, labNumLoc.X)
 			labNum(n).Cursor = Cursors.Hand
 			labTitle(n).Cursor = Cursors.Hand
 			' An empty Func leaves the labels' previous Name in place.
@@ -129,7 +129,7 @@ Partial Public Class frmMain
 			labTitle(i).ForeColor = colorNormal
 			MenuText(i, "", 0, "", 0, menuTitle(ID, i), menuID(ID, i))
 		Next
-		labPage.Text = PageCurrent.ToString & "/" & PageTotel.ToString
+		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
 		MenuList = 0
 		inShowMenu = False
 	End Sub
@@ -145,10 +145,10 @@ Partial Public Class frmMain
 				MenuText(i, , , , , "")
 			End If
 		Next
-		' PageCurrent only changes when Page is within PageTotel; the page label always shows
+		' PageCurrent only changes when Page is within PageTotal; the page label always shows
 		' PageCurrent.
-		If Page <= PageTotel Then PageCurrent = Page
-		labPage.Text = PageCurrent.ToString & "/" & PageTotel.ToString
+		If Page <= PageTotal Then PageCurrent = Page
+		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
 		MenuList = 2
 		inShowMenu = False
 	End Sub
@@ -172,23 +172,23 @@ Partial Public Class frmMain
 				MenuText(i, , , , , "")
 			End If
 		Next
-		If Page <= PageTotel Then PageCurrent = Page
-		labPage.Text = PageCurrent.ToString & "/" & PageTotel.ToString
+		If Page <= PageTotal Then PageCurrent = Page
+		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
 		MenuList = 1
 		inShowMenu = False
 	End Sub
 	Sub qtySong(ByVal SQL As String, ByVal theLevel As Short)
 		PageCurrent = 1
 		Dim n As Integer = getdbSong(SQL)
-		PageTotel = n \ 10
-		If n Mod 10 > 0 Then PageTotel += 1
+		PageTotal = n \ 10
+		If n Mod 10 > 0 Then PageTotal += 1
 		For i As Short = 1 To theLevel
 			ReSetMenuLevel(i)
 		Next
 	End Sub
 	Sub ShowQue(Optional ByVal Page As Short = 1)
 		inShowMenu = True
-		' An empty queue leaves PageCurrent and PageTotel at 0, so 0 is drawn as page 1.
+		' An empty queue leaves PageCurrent and PageTotal at 0, so 0 is drawn as page 1.
 		If Page = 0 Then Page = 1
 		For i As Integer = 1 To 10
 			Dim I2 As Integer = (Page - 1) * 10 + i
@@ -208,8 +208,8 @@ Partial Public Class frmMain
 				MenuText(i, , , , , "")
 			End If
 		Next
-		If Page <= PageTotel Then PageCurrent = Page
-		labPage.Text = PageCurrent.ToString & "/" & PageTotel.ToString
+		If Page <= PageTotal Then PageCurrent = Page
+		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
 		MenuList = 3
 		inShowMenu = False
 	End Sub
@@ -230,9 +230,9 @@ Partial Public Class frmMain
 			Case "Que"
 				If CDbl(theOption) = 1 Then
 					tmpInt = QueCount
-					PageTotel = tmpInt \ 10
-					If tmpInt Mod 10 > 0 Then PageTotel += 1
-					PageCurrent = PageTotel
+					PageTotal = tmpInt \ 10
+					If tmpInt Mod 10 > 0 Then PageTotal += 1
+					PageCurrent = PageTotal
 					For i As Short = 1 To menuNow
 						ReSetMenuLevel(i)
 					Next
@@ -244,8 +244,8 @@ Partial Public Class frmMain
 				End If
 			Case "Singer"
 				tmpInt = getdbSinger(CByte(theOption), "")
-				PageTotel = tmpInt \ 10
-				If tmpInt Mod 10 > 0 Then PageTotel += 1
+				PageTotal = tmpInt \ 10
+				If tmpInt Mod 10 > 0 Then PageTotal += 1
 				For i As Short = 1 To menuNow
 					ReSetMenuLevel(i)
 				Next
@@ -288,24 +288,24 @@ Partial Public Class frmMain
 					Select Case tmpMenuNo
 						Case 1
 							clearMenuLevel()
-							PageCurrent = 1 : PageTotel = 1
+							PageCurrent = 1 : PageTotal = 1
 							SetMenuLevel(1, "Menu_1", menuTitle(1, 0))
 							menuNow = 1
 							ShowMenu(1)
 						Case 2, 4, 7, 8, 9, 13
-							PageCurrent = 1 : PageTotel = 1
+							PageCurrent = 1 : PageTotal = 1
 							menuNow = 2
 							ReSetMenuLevel(menuNow - 1)
 							SetMenuLevel(menuNow, "Menu_" & tmpMenuNo.ToString, menuTitle(tmpMenuNo, 0))
 							ShowMenu(tmpMenuNo)
 						Case 3
-							PageCurrent = 1 : PageTotel = 1
+							PageCurrent = 1 : PageTotal = 1
 							For i As Short = 1 To 3
 								ReSetMenuLevel(i)
 							Next
 							ShowMenu(tmpMenuNo)
 						Case 6
-							PageCurrent = 1 : PageTotel = 1
+							PageCurrent = 1 : PageTotal = 1
 							' Back and the breadcrumb rebuild the Juyin level where it stands.
 							If menuLevel(menuNow).Menu <> "Menu_6" Then menuNow += 1
 							For i As Short = 1 To menuNow - 1
@@ -413,8 +413,8 @@ Partial Public Class frmMain
 						' it was inserted next.
 						If (QueCount - QuePoint) = 1 Or Inc Then checkNextSong() : SetMarkeeString("")
 						If MenuList = 3 Then
-							PageTotel = QueCount \ 10
-							If QueCount Mod 10 > 0 Then PageTotel += 1
+							PageTotal = QueCount \ 10
+							If QueCount Mod 10 > 0 Then PageTotal += 1
 							ShowQue(PageCurrent)
 						End If
 						' A song queued while autoplay is running ends autoplay and cuts the
@@ -442,11 +442,11 @@ Partial Public Class frmMain
 			Que(i - 1) = Que(i)
 		Next
 		QueCount -= 1
-		PageTotel = QueCount \ 10
-		If QueCount Mod 10 > 0 Then PageTotel += 1
+		PageTotal = QueCount \ 10
+		If QueCount Mod 10 > 0 Then PageTotal += 1
 		' Keeps the view on the last remaining page after its final entry is removed.
-		If PageCurrent > PageTotel Then
-			PageCurrent = PageTotel
+		If PageCurrent > PageTotal Then
+			PageCurrent = PageTotal
 		End If
 		ShowQue(PageCurrent)
 	End Sub

@@ -243,8 +243,8 @@ Partial Public Class frmMain
             End If
             If MenuList = 3 Then                            ' 已點歌曲才執行；因為PageCurrent只用於已點歌曲
                 ' Ten songs per page, rounded up: 23 queued songs give 2 + 1 = 3 pages.
-                PageTotel = QueCount \ 10
-                If QueCount Mod 10 > 0 Then PageTotel += 1
+                PageTotal = QueCount \ 10
+                If QueCount Mod 10 > 0 Then PageTotal += 1
                 ShowQue(PageCurrent)
             End If
         Next n

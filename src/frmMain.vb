@@ -56,9 +56,9 @@ Partial Public Class frmMain
     ''' Short limits page numbers to 32767.
     ''' </summary>
     Dim PageCurrent As Short
-    Dim PageTotel As Short
+    Dim PageTotal As Short
     Dim labNumLoc As Point
-    Dim Remaing As Boolean = False
+    Dim Remaining As Boolean = False
     Dim isStart As Boolean = False
     Dim MenuList As Integer = 1
     Dim quePlayed As String = ""
@@ -91,7 +91,7 @@ Partial Public Class frmMain
 
     Dim FadeSpeed As Integer = 2
     Dim InFade As Boolean = False
-    Dim xOpacticy As Integer
+    Dim xOpacity As Integer
     ''' <summary>
     ''' A bound of 20 makes room for 21 buttons, indexes 0 to 20.
     ''' </summary>

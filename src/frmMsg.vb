@@ -8,7 +8,7 @@ Public Class frmMsg
     Public msgSize As Double = 1
     Public msgFont As String
     Private FadeSpeed As Integer
-    Private xOpacticy As Integer
+    Private xOpacity As Integer
     Private placed As Point
 
     ''' <summary>
@@ -74,33 +74,33 @@ Public Class frmMsg
     End Sub
 
     ''' <summary>
-    ''' Steps the opacity towards theOpacticy percent by timer, or sets it at once when FadeEffect
+    ''' Steps the opacity towards theOpacity percent by timer, or sets it at once when FadeEffect
     ''' is off. A later call takes over from a fade that is running.
     ''' </summary>
-    Public Sub FadeTo(ByVal theOpacticy As Integer, Optional ByVal FadeSpd As Integer = 2)
+    Public Sub FadeTo(ByVal theOpacity As Integer, Optional ByVal FadeSpd As Integer = 2)
         If FadeEffect = False Then
             timerFade.Enabled = False
-            Me.Opacity = theOpacticy / 100
+            Me.Opacity = theOpacity / 100
             Exit Sub
         End If
-        xOpacticy = theOpacticy
-        FadeSpeed = IIf(Me.Opacity * 100 > theOpacticy, -FadeSpd, FadeSpd)
+        xOpacity = theOpacity
+        FadeSpeed = IIf(Me.Opacity * 100 > theOpacity, -FadeSpd, FadeSpd)
         timerFade.Enabled = True
     End Sub
 
     Private Sub timerFade_Tick(ByVal sender As Object, ByVal e As EventArgs) Handles timerFade.Tick
-        Dim C_Opactity As Double = Me.Opacity * 100
-        If C_Opactity = xOpacticy Then
+        Dim nowOpacity As Double = Me.Opacity * 100
+        If nowOpacity = xOpacity Then
             timerFade.Enabled = False
             Exit Sub
         End If
-        C_Opactity += FadeSpeed
+        nowOpacity += FadeSpeed
         ' Clamping lands on the target exactly, so the check above stops the timer.
         If FadeSpeed > 0 Then
-            If C_Opactity > xOpacticy Then C_Opactity = xOpacticy
+            If nowOpacity > xOpacity Then nowOpacity = xOpacity
         Else
-            If C_Opactity < xOpacticy Then C_Opactity = xOpacticy
+            If nowOpacity < xOpacity Then nowOpacity = xOpacity
         End If
-        Me.Opacity = C_Opactity / 100
+        Me.Opacity = nowOpacity / 100
     End Sub
 End Class
