@@ -8,7 +8,7 @@ Module Main
         Dim L As Integer
         Dim LenName As Integer
         Dim So As jetSong
-        Dim fName As String, f As String = ""
+        Dim f As String = ""
 
         ' FullName needs a backslash or a slash. With none, c stays 0 and Mid below throws on the
         ' invalid start and length.
@@ -196,7 +196,7 @@ Module Main
     Public Sub LoadSetting()
         'Procedure 進入系統前的初始設定，存入全域變數
 
-        Dim J As Short, k As Short
+        Dim J As Short
         Dim s() As String
 
         '取得程式所在路徑
@@ -407,8 +407,7 @@ Module Main
     End Function
 
     Public Function getAutoPlaySong(Optional ByVal SQL As String = "") As Integer
-        Dim J As Integer, i As Short
-        getAutoPlaySong = 0 : J = 0 : i = 0
+        Dim J As Integer = 0
 
         ' The default query reads the view created in initData. Any SQL given runs verbatim, with
         ' no parameters.
@@ -432,8 +431,7 @@ Module Main
     End Function
 
     Public Function getdbSong(Optional ByVal SQL As String = "") As Integer
-        Dim J As Integer, i As Short
-        getdbSong = 0 : J = 0 : i = 0
+        Dim J As Integer = 0
 
         If SQL = "" Then SQL = "Select * From qty_SongNew"
         cmd.CommandText = SQL
@@ -490,7 +488,7 @@ Module Main
         ' runs once per database; any other column count skips it.
         If columnCount = 14 Then
             '更改資料表
-            cmd.CommandText = "ALTER TABLE Tbl_Song ADD COLUMN " & "Song_LastPlay DateTime"
+            cmd.CommandText = "ALTER TABLE Tbl_Song ADD COLUMN Song_LastPlay DateTime"
             cmd.Connection = conn
             cmd.ExecuteNonQuery()
 

@@ -83,9 +83,7 @@ Public Class frmExt
 
             InFade = True
 
-            Dim C_O As Double = Me.Opacity * 100
-
-            If C_O > theOpacity Then
+            If Me.Opacity * 100 > theOpacity Then
 
                 FadeSpeed = -FadeSpd
 
@@ -105,31 +103,25 @@ Public Class frmExt
     ''' </summary>
     Private Sub timerFade_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles timerFade.Tick
 
-        Dim I_theOpacticy As Integer = xOpacity
-
-        Dim I_FadeSpeed As Integer
-
         Dim nowOpacity As Double = Me.Opacity * 100
 
-        I_FadeSpeed = FadeSpeed
-
-        If nowOpacity = I_theOpacticy Then
+        If nowOpacity = xOpacity Then
             timerFade.Enabled = False
             InFade = False
             Exit Sub
         End If
 
-        nowOpacity += I_FadeSpeed
+        nowOpacity += FadeSpeed
 
-        If I_FadeSpeed > 0 Then
+        If FadeSpeed > 0 Then
 
             ' Clamping lands on the target exactly, so the equality check above can stop the
             ' timer.
-            If nowOpacity > I_theOpacticy Then nowOpacity = I_theOpacticy
+            If nowOpacity > xOpacity Then nowOpacity = xOpacity
 
         Else
 
-            If nowOpacity < I_theOpacticy Then nowOpacity = I_theOpacticy
+            If nowOpacity < xOpacity Then nowOpacity = xOpacity
 
         End If
 

@@ -340,10 +340,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub cmdButton_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim theButtonName As String
-
-        theButtonName = CType(sender, Button).Name
-        HitButton(theButtonName)
+        HitButton(CType(sender, Button).Name)
         ' Moves focus off the clicked button.
         Button1.Focus()
 
@@ -395,9 +392,7 @@ Partial Public Class frmMain
 
     End Sub
     Private Sub labMenu_Click(ByVal sender As Object, ByVal e As System.EventArgs)
-        Dim menuName As String
-        menuName = CType(sender, Label).Name
-        MenuKey(menuName, True)
+        MenuKey(CType(sender, Label).Name, True)
     End Sub
 
     Private Sub cmdExit_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExit.Click
@@ -442,25 +437,21 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub timerFade_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timerFade.Tick
-        Dim FadeStep As Integer
-        Dim RangeTo As Integer
         Dim x As Double
-        RangeTo = xOpacity
         x = Opacity * 100
-        FadeStep = FadeSpeed
         ' FadeSpeed is a signed step in percent and xOpacity is the target percent. Clamping to
-        ' the target makes x equal RangeTo exactly so the timer can stop. Example: at 30 with step
+        ' the target makes x equal xOpacity exactly so the timer can stop. Example: at 30 with step
         ' 10 and target 100, opacity goes 40, 50 ... 100. A step pointing away from the target
         ' snaps straight to it.
-        If x <> RangeTo Then
-            x = x + FadeStep
-            If FadeStep > 0 Then
-                If x > RangeTo Then
-                    x = RangeTo
+        If x <> xOpacity Then
+            x = x + FadeSpeed
+            If FadeSpeed > 0 Then
+                If x > xOpacity Then
+                    x = xOpacity
                 End If
             Else
-                If x < RangeTo Then
-                    x = RangeTo
+                If x < xOpacity Then
+                    x = xOpacity
                 End If
             End If
             Opacity = x / 100

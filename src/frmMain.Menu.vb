@@ -67,7 +67,7 @@ Partial Public Class frmMain
 		Dim firstSinger As String
 		Dim otherSingers As String
 		Dim MultiSinger As Boolean
-		exBool = CBool(Title <> "")
+		exBool = Title <> ""
 		If exBool Then
 			labNum(n).Text = n.ToString
 			If SingerID > 0 Then

@@ -11,7 +11,6 @@ Partial Public Class frmMain
         ' 序列播放隨到隨播，會播放當時的Que裡第一首。
         '----------------------------------------------------------------------------------------------
         '===============================================================================================
-        Dim tmpS As String = ""
         Dim tmpN As Integer
         If AutoPlayMode Then
             ' Loading stays True from the play call until SetFirstPlayStatus. A new start is
@@ -129,7 +128,7 @@ Partial Public Class frmMain
             ' Example: 720x480 gives 1.5 and is cropped to fill, 1920x1080 gives 1.78 and is shown
             ' as is. A zero source height gives Infinity or NaN rather than an error, because the
             ' division is floating point.
-            wScale = CDbl(frmExt.player.currentMedia.imageSourceWidth) / frmExt.player.currentMedia.imageSourceHeight
+            wScale = frmExt.player.currentMedia.imageSourceWidth / frmExt.player.currentMedia.imageSourceHeight
             frmExt.player.Visible = False
             If wScale > 1.5 Then            ' 1.5以下長寬一樣調正，以上則深高調正
                 PlayerFullSetting(False)
@@ -591,10 +590,8 @@ Partial Public Class frmMain
         End If
     End Sub
     Private Function theTime(ByVal sec As Integer) As String
-        Dim tmpS As String = ""
         ' Minutes are not wrapped into hours: 125 gives "02:05" and 3725 gives "62:05".
-        tmpS = Format(sec \ 60, "00") & ":" & Format(sec Mod 60, "00")
-        Return tmpS
+        Return Format(sec \ 60, "00") & ":" & Format(sec Mod 60, "00")
     End Function
 
 End Class

@@ -50,9 +50,8 @@ Module modAPI
     ''' short. A missing key, section or file gives "" because the default passed is empty.
     ''' </summary>
     Public Function GetINI(AppName As String, KeyName As String, Filename As String) As String
-        Dim RC As UInt32, strResult As StringBuilder = New StringBuilder(512), nSize As UInt32
-        nSize = Convert.ToUInt32(512)
-        RC = GetPrivateProfileString(AppName, KeyName, "", strResult, nSize, Filename)
+        Dim strResult As StringBuilder = New StringBuilder(512)
+        GetPrivateProfileString(AppName, KeyName, "", strResult, 512, Filename)
         GetINI = strResult.ToString
     End Function
     ''' <summary>
@@ -84,7 +83,7 @@ Module modAPI
     ''' </summary>
     Public Function SysValue(AppName As String, KeyName As String, Optional DefaultValue As String = "") As String
         Dim strFile As String = myPath.FullPath & "\JetKTV.ini"
-        SysValue = Trim(GetINI(AppName, KeyName, myPath.FullPath & "\JetKTV.ini"))
+        SysValue = Trim(GetINI(AppName, KeyName, strFile))
         If SysValue = "" Then SysValue = DefaultValue
         Return SysValue
     End Function
@@ -94,14 +93,12 @@ Module modAPI
     ''' write succeeded.
     ''' </summary>
     Public Function StoreINI(AppName As String, KeyName As String, KeyValue As String, Filename As String) As UInt32
-        Dim nSize As UInt32 = Convert.ToUInt32(512), strTemp As StringBuilder = New StringBuilder(1024), RC As UInt32
-        strTemp = strTemp.Append(KeyValue)
-        RC = SaveINI(AppName, KeyName, strTemp, Filename)
-        Return RC
+        Dim strTemp As StringBuilder = New StringBuilder(1024)
+        strTemp.Append(KeyValue)
+        Return SaveINI(AppName, KeyName, strTemp, Filename)
     End Function
     Public Sub StoreValue(AppName As String, KeyName As String, KeyValue As String)
-        Dim RC As Long
-        RC = StoreINI(AppName, KeyName, KeyValue, myPath.FullPath & "\JetKTV.ini")
+        StoreINI(AppName, KeyName, KeyValue, myPath.FullPath & "\JetKTV.ini")
     End Sub
     ''' <summary>
     ''' The language file is loaded on every call. A missing or malformed file throws before the
@@ -164,11 +161,10 @@ Module modAPI
     ''' tables are filled only on success.
     ''' </summary>
     Public Function CMAudio_CheckInterface() As Boolean
-        Dim RC As Integer
         ' Cleared first so that a failed or throwing call reads as 0.
         pInterface = 0
         On Error Resume Next
-        RC = CMSUP_GetInterface(pInterface)
+        CMSUP_GetInterface(pInterface)
         On Error GoTo 0
         If pInterface = 0 Then
             CMAudio_CheckInterface = False
@@ -248,9 +244,8 @@ Module modAPI
         CMAudio_CheckInterface = True
     End Function
     Public Function CMAudio_ReleaseInterface() As Boolean
-        Dim RC As Integer
         On Error Resume Next
-        RC = CMSUP_ReleaseInterface(pInterface)
+        CMSUP_ReleaseInterface(pInterface)
         On Error GoTo 0
         pInterface = 0
     End Function
@@ -258,9 +253,9 @@ Module modAPI
     ''' Any nonzero state counts as enabled. A failed call leaves bEnable at 0, which reads as off.
     ''' </summary>
     Public Function CMAudio_GetKaraoke() As Boolean
-        Dim RC As Integer, bEnable As Integer = 0
+        Dim bEnable As Integer = 0
         On Error Resume Next
-        RC = CMSUP_GetKaraokeState(pInterface, bEnable)
+        CMSUP_GetKaraokeState(pInterface, bEnable)
         On Error GoTo 0
         If bEnable = 0 Then
             CMAudio_GetKaraoke = False
@@ -272,23 +267,23 @@ Module modAPI
     ''' True is sent as 1 and False as 0.
     ''' </summary>
     Public Function CMAudio_SetKaraoke(Enable As Boolean) As Boolean
-        Dim RC As Integer, bEnable As Integer = 0
+        Dim bEnable As Integer = 0
         If Enable Then bEnable = 1
         On Error Resume Next
-        RC = CMSUP_SetKaraokeState(pInterface, bEnable)
+        CMSUP_SetKaraokeState(pInterface, bEnable)
         On Error GoTo 0
     End Function
     Public Function CMAudio_SetKeyShiftState(Enable As Boolean) As Boolean
-        Dim RC As Integer, bEnable As Integer = 0
+        Dim bEnable As Integer = 0
         If Enable Then bEnable = 1
         On Error Resume Next
-        RC = CMSUP_SetKeyShiftState(pInterface, bEnable)
+        CMSUP_SetKeyShiftState(pInterface, bEnable)
         On Error GoTo 0
     End Function
     Public Function CMAudio_GetKeyShiftState() As Boolean
-        Dim RC As Integer, bEnable As Integer = 0
+        Dim bEnable As Integer = 0
         On Error Resume Next
-        RC = CMSUP_GetKeyShiftState(pInterface, bEnable)
+        CMSUP_GetKeyShiftState(pInterface, bEnable)
         On Error GoTo 0
         If bEnable = 0 Then
             CMAudio_GetKeyShiftState = False
@@ -300,20 +295,20 @@ Module modAPI
     ''' The level is clamped to -4..4 before the call: 7 is sent as 4 and -9 as -4.
     ''' </summary>
     Public Function CMAudio_SetKeyShift(nKey As Integer) As Boolean
-        Dim RC As Integer, nLevel As Integer = nKey
+        Dim nLevel As Integer = nKey
         If nLevel > 4 Then nLevel = 4
         If nLevel < -4 Then nLevel = -4
         On Error Resume Next
-        RC = CMSUP_SetKeyShiftLevel(pInterface, nLevel)
+        CMSUP_SetKeyShiftLevel(pInterface, nLevel)
         On Error GoTo 0
     End Function
     ''' <summary>
     ''' A failed call returns 0, which cannot be told apart from no shift.
     ''' </summary>
     Public Function CMAudio_GetKeyShift() As Integer
-        Dim RC As Integer, nLevel As Integer = 0
+        Dim nLevel As Integer = 0
         On Error Resume Next
-        RC = CMSUP_GetKeyShiftLevel(pInterface, nLevel)
+        CMSUP_GetKeyShiftLevel(pInterface, nLevel)
         On Error GoTo 0
         '-4 ~ 4
         CMAudio_GetKeyShift = nLevel
@@ -322,17 +317,17 @@ Module modAPI
     ''' The mode is clamped to 0..11, the index range of EQName.
     ''' </summary>
     Public Function CMAudio_SetEQMode(nMode As Integer) As Boolean
-        Dim RC As Integer, nLevel As Integer = nMode
+        Dim nLevel As Integer = nMode
         If nLevel > 11 Then nLevel = 11
         If nLevel < 0 Then nLevel = 0
         On Error Resume Next
-        RC = CMSUP_SetEQMode(pInterface, nLevel)
+        CMSUP_SetEQMode(pInterface, nLevel)
         On Error GoTo 0
     End Function
     Public Function CMAudio_GetEQMode() As Integer
-        Dim RC As Integer, nLevel As Integer = 0
+        Dim nLevel As Integer = 0
         On Error Resume Next
-        RC = CMSUP_GetEQMode(pInterface, nLevel)
+        CMSUP_GetEQMode(pInterface, nLevel)
         On Error GoTo 0
         '0 ~ 11
         CMAudio_GetEQMode = nLevel
@@ -341,17 +336,17 @@ Module modAPI
     ''' The mode is clamped to 0..27, the index range of EnvName.
     ''' </summary>
     Public Function CMAudio_SetEnvMode(nMode As Integer) As Boolean
-        Dim RC As Integer, nLevel As Integer = nMode
+        Dim nLevel As Integer = nMode
         If nLevel > 27 Then nLevel = 27
         If nLevel < 0 Then nLevel = 0
         On Error Resume Next
-        RC = CMSUP_SetEnvMode(pInterface, nLevel)
+        CMSUP_SetEnvMode(pInterface, nLevel)
         On Error GoTo 0
     End Function
     Public Function CMAudio_GetEnvMode() As Integer
-        Dim RC As Integer, nLevel As Integer = 0
+        Dim nLevel As Integer = 0
         On Error Resume Next
-        RC = CMSUP_GetEnvMode(pInterface, nLevel)
+        CMSUP_GetEnvMode(pInterface, nLevel)
         On Error GoTo 0
         '0 ~ 27
         CMAudio_GetEnvMode = nLevel

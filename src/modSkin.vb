@@ -62,8 +62,7 @@ Module modSkin
     ''' 13 is PgUp and 14 is PgDn. In imageFunc, 0 is Cut, 1 is Channel and 2 is Func.
     ''' </summary>
     Public Sub InitSkin_Image()
-        Dim strTemp As String = ""
-        strTemp = myPath.FullPath & "/Skin/" & Skin & "/"
+        Dim strTemp As String = myPath.FullPath & "/Skin/" & Skin & "/"
         frmMain.BackgroundImage = Image.FromFile(strTemp & SkinValue("Setting", "Image", "Screen.bmp"))
         For i As Int16 = 0 To 11
             frmMain.imageNum.Images.Add(Image.FromFile(strTemp & "B_" & i.ToString & ".png"))
