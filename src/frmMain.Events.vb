@@ -47,7 +47,7 @@ Partial Public Class frmMain
             If JuyinK <= 0 Then
                 labJuyin.Text &= "＿"
                 Juyin = False
-                JuyinK = 8
+                JuyinK = JET_JuyinTimeOut
                 JuyinPos = 0
                 CheckJuyin(100)
                 LastJuyinKey = 999
@@ -477,7 +477,7 @@ Partial Public Class frmMain
                 Next
             Else
                 Juyin = False
-                JuyinK = 8
+                JuyinK = JET_JuyinTimeOut
                 JuyinPos = 0
                 CheckJuyin(100)
                 LastJuyinKey = 999
@@ -494,7 +494,7 @@ Partial Public Class frmMain
         ' Input is capped at 8 characters, counting the trailing slot.
         If Len(labJuyin.Text) = 8 Then Exit Sub
         Juyin = True
-        JuyinK = 8
+        JuyinK = JET_JuyinTimeOut
         ' Pressing a different key commits the pending character by opening a new "＿" slot.
         ' Pressing the same key again cycles within JuyinCode(n); for a 3-character code the
         ' fourth press returns to the first.

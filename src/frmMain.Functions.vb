@@ -149,11 +149,11 @@ Partial Public Class frmMain
             Case "PGDN"
                 If PageCurrent < PageTotal Then
                     Select Case MenuList
-                        Case 1
+                        Case JET_menuSONG
                             ShowSongs(PageCurrent + 1)
-                        Case 2
+                        Case JET_menuSINGER
                             ShowSinger(PageCurrent + 1)
-                        Case 3
+                        Case JET_menuQUE
                             ShowQue(PageCurrent + 1)
                     End Select
                     menuLevel(menuNow).Page = PageCurrent
@@ -161,11 +161,11 @@ Partial Public Class frmMain
             Case "PGUP"
                 If PageCurrent > 1 Then
                     Select Case MenuList
-                        Case 1
+                        Case JET_menuSONG
                             ShowSongs(PageCurrent - 1)
-                        Case 2
+                        Case JET_menuSINGER
                             ShowSinger(PageCurrent - 1)
-                        Case 3
+                        Case JET_menuQUE
                             ShowQue(PageCurrent - 1)
                     End Select
                     menuLevel(menuNow).Page = PageCurrent
@@ -192,24 +192,24 @@ Partial Public Class frmMain
                 End If
             ' Channel 1 is music, 2 vocal and 3 stereo. From stereo this toggle goes to vocal.
             Case "CHANNEL"
-                If Channel = 2 Then
+                If Channel = JET_VOCAL Then
                     playFunc("MUSIC")
                 Else
                     playFunc("VOCAL")
                 End If
             Case "VOCAL"
                 frmExt.SetChannel(Song_Now.VocalChannel)
-                Channel = 2
+                Channel = JET_VOCAL
                 cmdNum(16).Text = txt_btnVocal
                 Status_Channel()
             Case "MUSIC"
                 frmExt.SetChannel(Song_Now.MusicChannel)
-                Channel = 1
+                Channel = JET_MUSIC
                 cmdNum(16).Text = txt_btnMusic
                 Status_Channel()
             Case "STEREO"
                 frmExt.SetChannel(Song_Now.StereoChannel)
-                Channel = 3
+                Channel = JET_STEREO
                 cmdNum(16).Text = txt_btnStereo
                 Status_Channel()
             Case "MUTE"
@@ -445,11 +445,11 @@ Partial Public Class frmMain
 
     Public Sub Status_Channel()
         Select Case Channel
-            Case 2
+            Case JET_VOCAL
                 ShowStatus(txt_Vocal, 30, "#ffffff")
-            Case 1
+            Case JET_MUSIC
                 ShowStatus(txt_Music, 30, "#ffffff")
-            Case 3
+            Case JET_STEREO
                 ShowStatus(txt_Stereo, 30, "#ffffff")
         End Select
     End Sub
@@ -511,8 +511,7 @@ Partial Public Class frmMain
              vbNullString)
 
             If hwndMe > 0 Then
-                ' &H4A is WM_COPYDATA.
-                SendMessage(hwndMe, &H4A, 0, _
+                SendMessage(hwndMe, WM_COPYDATA, 0, _
                  oCDS)
             End If
         Loop Until hwndMe = 0
@@ -654,8 +653,8 @@ Partial Public Class frmMain
         cmdNum(15).Text = txt_btnPlay
 
 
-        If MenuList = 1 Then ChangeSongList()
-        If MenuList = 3 Then ChangeQueList()
+        If MenuList = JET_menuSONG Then ChangeSongList()
+        If MenuList = JET_menuQUE Then ChangeQueList()
 
     End Sub
 

@@ -149,7 +149,7 @@ Partial Public Class frmMain
 		' PageCurrent.
 		If Page <= PageTotal Then PageCurrent = Page
 		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
-		MenuList = 2
+		MenuList = JET_menuSINGER
 		inShowMenu = False
 	End Sub
 	Sub ShowSongs(Optional ByVal Page As Integer = 1)
@@ -174,7 +174,7 @@ Partial Public Class frmMain
 		Next
 		If Page <= PageTotal Then PageCurrent = Page
 		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
-		MenuList = 1
+		MenuList = JET_menuSONG
 		inShowMenu = False
 	End Sub
 	Sub qtySong(ByVal SQL As String, ByVal theLevel As Short)
@@ -210,7 +210,7 @@ Partial Public Class frmMain
 		Next
 		If Page <= PageTotal Then PageCurrent = Page
 		labPage.Text = PageCurrent.ToString & "/" & PageTotal.ToString
-		MenuList = 3
+		MenuList = JET_menuQUE
 		inShowMenu = False
 	End Sub
 	Sub BuildMenu(ByVal MenuNo As String, Optional ByVal theOption As String = "")
@@ -406,13 +406,13 @@ Partial Public Class frmMain
 						' The leading "|" keeps 12 from matching the end of 112.
 						If InStr("|" & quePlayed, "|" & .SongID & "|") = 0 Then
 							quePlayed += .SongID & "|"
-							If MenuList = 1 Then ChangeSongList()
-							If MenuList = 3 Then ChangeQueList()
+							If MenuList = JET_menuSONG Then ChangeSongList()
+							If MenuList = JET_menuQUE Then ChangeQueList()
 						End If
 						' Next-song info is refreshed when this is the only song waiting or when
 						' it was inserted next.
 						If (QueCount - QuePoint) = 1 Or Inc Then checkNextSong() : SetMarkeeString("")
-						If MenuList = 3 Then
+						If MenuList = JET_menuQUE Then
 							PageTotal = QueCount \ 10
 							If QueCount Mod 10 > 0 Then PageTotal += 1
 							ShowQue(PageCurrent)

@@ -152,8 +152,8 @@ Partial Public Class frmMain
             playFunc(DefaultChannel, "")
         End If
         Loading = False
-        If MenuList = 1 Then ChangeSongList()
-        If MenuList = 3 Then ChangeQueList()
+        If MenuList = JET_menuSONG Then ChangeSongList()
+        If MenuList = JET_menuQUE Then ChangeQueList()
         ' Only songs from the queue are counted; auto-play songs never change Song_Count or
         ' Song_LastPlay.
         If Not AutoPlayMode Then            ' 若非自動播放，更新tbl_Song歌曲資料
@@ -184,11 +184,11 @@ Partial Public Class frmMain
             ' Windows Media Player states: 1 Stopped, 2 Paused, 3 Playing, 8 MediaEnded, 9
             ' Transitioning, 10 Ready.
             Select Case .playState
-                Case 9                          ' Loading
+                Case WMPLib.WMPPlayState.wmppsTransitioning
                     lcdDisplay.Text = "LOADING"
                     playerReady = True
                     ShowLCD("")
-                Case 3, 2                       ' Playing, Paused
+                Case WMPLib.WMPPlayState.wmppsPlaying, WMPLib.WMPPlayState.wmppsPaused
                     If .playState = WMPLib.WMPPlayState.wmppsPaused Then
                         lcdDisplay.Text = "PAUSE"
                         ShowLCD("Pause")
@@ -199,13 +199,13 @@ Partial Public Class frmMain
                     ' even if the song is paused before it starts.
                     If FirstPlaying Then SetFirstPlayStatus()
                     Playing = True              ' 只要播放中，就設定為True
-                Case 10                         ' Ready
+                Case WMPLib.WMPPlayState.wmppsReady
                     lcdDisplay.Text = "READY"
                     If Playing Then             ' 若現在是播放中才執行；因為AxPlayer.Player 會重複發出playStateChanged代碼=8
                         StopPlay()              ' 設定OSD訊息及運作狀態，最後運作項目賦於FALSE
                         ShowLCD("Stop")
                     End If
-                Case 8                          ' MediaEnded
+                Case WMPLib.WMPPlayState.wmppsMediaEnded
                     If RepeatMode = 1 Then
                         ' Repeat seeks back to the start instead of taking the stop path.
                         .Ctlcontrols.currentPosition = 0
@@ -219,7 +219,7 @@ Partial Public Class frmMain
                             frmExt.player.Visible = True
                         End If
                     End If
-                Case 1                          ' Stop or MediaEnd
+                Case WMPLib.WMPPlayState.wmppsStopped
                     StopPlay()
             End Select
         End With
@@ -240,7 +240,7 @@ Partial Public Class frmMain
                 checkNextSong()                                         ' 隨時注意下一首歌，適時設定下一首為空白。
                 SetMarkeeString("")
             End If
-            If MenuList = 3 Then                            ' 已點歌曲才執行；因為PageCurrent只用於已點歌曲
+            If MenuList = JET_menuQUE Then                  ' 已點歌曲才執行；因為PageCurrent只用於已點歌曲
                 ' Ten songs per page, rounded up: 23 queued songs give 2 + 1 = 3 pages.
                 PageTotal = QueCount \ 10
                 If QueCount Mod 10 > 0 Then PageTotal += 1
@@ -429,23 +429,21 @@ Partial Public Class frmMain
                 playFunc("PAUSE", "")
             Case K_0, K_1, K_2, K_3, K_4, K_5, K_6, K_7, K_8, K_9               ' 點歌機數字鍵
                 If inJuyin Then
-                    ' Keys.D0 is 48, so KeyCode - 48 gives the digit 0 to 9.
-                    JuyinClick(KeyCode - 48)                                 ' 若進入注音輸入
+                    JuyinClick(KeyCode - Keys.D0)                            ' 若進入注音輸入
                 Else
                     If PlayerZoom Then
-                        ScreenKey(KeyCode - 48)
+                        ScreenKey(KeyCode - Keys.D0)
                     Else
                         Keyin("K_" & Chr(KeyCode))
                     End If
                 End If
             Case "NUMPAD0", "NUMPAD1", "NUMPAD2", "NUMPAD3", "NUMPAD4", "NUMPAD5", "NUMPAD6", "NUMPAD7", "NUMPAD8", "NUMPAD9"
                 If inJuyin Then
-                    ' Keys.NumPad0 is 96. KeyCode - 48 maps a keypad digit to the same
-                    ' "K_0".."K_9" name as the top row.
-                    JuyinClick(KeyCode - 96)                                 ' 若進入注音輸入
+                    ' KeyCode - 48 maps a keypad digit to the same "K_0".."K_9" name as the top row.
+                    JuyinClick(KeyCode - Keys.NumPad0)                       ' 若進入注音輸入
                 Else
                     If PlayerZoom Then
-                        ScreenKey(KeyCode - 96)
+                        ScreenKey(KeyCode - Keys.NumPad0)
                     Else
                         Keyin("K_" & Chr(KeyCode - 48))
                     End If
@@ -458,8 +456,8 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub ScreenKey(ByVal n As Integer)
         inScreen = True
-        ' The counter is reset to 25 on every key, including ignored ones.
-        inScreenCount = 25
+        ' The counter is reset on every key, including ignored ones.
+        inScreenCount = JET_ScreenCount
         If n < 10 Then
             If inScreenText.Length = 6 Then
                 Exit Sub
@@ -498,7 +496,7 @@ Partial Public Class frmMain
                     ' Keys.NumPad0 is 96, so e.KeyCode - 48 is the character "0" to "9".
                     Keyin("K_" & Chr(e.KeyCode - 48))
                 Else
-                    ScreenKey(e.KeyCode - 96)
+                    ScreenKey(e.KeyCode - Keys.NumPad0)
                 End If
             Case Keys.Up
                 playFunc("VOL_UP", "")

@@ -60,7 +60,7 @@ Partial Public Class frmMain
     Dim labNumLoc As Point
     Dim Remaining As Boolean = False
     Dim isStart As Boolean = False
-    Dim MenuList As Integer = 1
+    Dim MenuList As Integer = JET_menuSONG
     Dim quePlayed As String = ""
     Dim AutoPlayMode As Boolean = False
     Dim UserStop As Boolean = False
@@ -75,13 +75,13 @@ Partial Public Class frmMain
     ''' Both names are declared as Double by this single clause.
     ''' </summary>
     Dim sizeMenuStandard, sizeMenuVS As Double
-    Dim JuyinK As Integer = 8
+    Dim JuyinK As Integer = JET_JuyinTimeOut
     Dim Juyin As Boolean = False
     Dim JuyinPos As Integer = 0
     Dim LastJuyinKey As Integer = 0
     Dim inScreenText As String = ""
     Dim inScreen As Boolean = False
-    Dim inScreenCount As Integer = 25
+    Dim inScreenCount As Integer = JET_ScreenCount
 
     Dim MenuArea As mod宣告.jetLocation
     Dim InsertMode As Boolean = False

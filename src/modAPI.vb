@@ -132,15 +132,15 @@ Module modAPI
     End Function
 
     ''' <summary>
-    ''' Presses and releases virtual key &amp;H90 only when the current Num Lock state differs from
+    ''' Presses and releases the Num Lock key only when the current Num Lock state differs from
     ''' Mode. Calling it again with the same Mode does nothing.
     ''' </summary>
     Public Sub NumLock(ByVal Mode As Boolean)
-        Dim byScan As Integer = MapVirtualKey(&H90, 0)
+        Dim byScan As Integer = MapVirtualKey(Keys.NumLock, 0)
         If My.Computer.Keyboard.NumLock <> Mode Then
-            keybd_event(&H90, byScan, 0, 0)
+            keybd_event(Keys.NumLock, byScan, 0, 0)
             ' Flag &H2 marks the key-up event. Without it the key would stay logically pressed.
-            keybd_event(&H90, byScan, &H2, 0)
+            keybd_event(Keys.NumLock, byScan, &H2, 0)
         End If
     End Sub
     ''' <summary>
