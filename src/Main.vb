@@ -180,9 +180,9 @@ Module Main
 
         End If
 
-        OSD_Message.theAlign(4)
-        OSD_Status.theAlign(2)
-        OSD_Keyin.theAlign(2)
+        OSD_Message.theAlign(ContentAlignment.TopRight)
+        OSD_Status.theAlign(ContentAlignment.TopCenter)
+        OSD_Keyin.theAlign(ContentAlignment.TopCenter)
 
     End Sub
 

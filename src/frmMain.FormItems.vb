@@ -52,7 +52,7 @@ Partial Public Class frmMain
         Dim xRestTop As Int16
 
         '是否為橫式，真為橫式，假則為直式
-        Dim I_Direction As Boolean
+        Dim HorizontalMode As Boolean
 
         '顯示控制面板
         Call SetLabel(lcdDisplay, "LCD")
@@ -95,7 +95,7 @@ Partial Public Class frmMain
         xMouseDown = theColor(SkinValue("NumButton", "MouseDown", ""))
 
         '為了配合MainButton的設定值是橫或直，這裡會在一開始設定好橫或直的開始點將是最左下角
-        I_Direction = (SkinValue("NumButton", "HMode", "") = "Yes")
+        HorizontalMode = (SkinValue("NumButton", "HMode", "") = "Yes")
 
         '設定開始的座標，間隔與大小
         xWidth = CInt(SkinValue("NumButton", "Width", ""))
@@ -106,7 +106,7 @@ Partial Public Class frmMain
         xVpos = CInt(SkinValue("NumButton", "VPos", ""))
 
         '設定ABCDE開始的點
-        If I_Direction = True Then
+        If HorizontalMode = True Then
             ' The three remaining keypad buttons start just past the 3x3 grid. In horizontal mode
             ' they start at the fourth column of the top row, otherwise at the fourth row of the
             ' first column. This must run before the 1-9 loop moves xLeft and xTop. Example: Left
@@ -162,7 +162,7 @@ Partial Public Class frmMain
             cmdNum(xCount1).BackgroundImage = imageNum.Images(xCount1)
 
             '設定不同直式或橫式橫向或直向加
-            If I_Direction = True Then
+            If HorizontalMode = True Then
                 ' Horizontal mode stacks the rest buttons down the fourth column; vertical mode
                 ' lays them along the fourth row.
                 xRestTop += xVpos
